@@ -1,0 +1,128 @@
+Imports System.Security.Cryptography
+Imports System.Text
+
+Public Class IxratecHelloLogin
+
+    Dim sha1o As New SHA1CryptoServiceProvider
+    Protected Overrides ReadOnly Property CreateParams As System.Windows.Forms.CreateParams
+        Get
+            On Error Resume Next
+            Dim wantTruns_cp = MyBase.CreateParams
+            wantTruns_cp.ExStyle = wantTruns_cp.ExStyle Or &H80000
+            Return wantTruns_cp
+        End Get
+    End Property
+    Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
+        Select Case m.Msg
+            Case &H20 'WM_SETCURSOR
+                m.Result = 1
+                Return
+        End Select
+        MyBase.WndProc(m)
+    End Sub
+
+    Private Sub ncenter_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        fade_in(Me.Handle, False)
+    End Sub
+
+    Private Sub ncenter_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        fade_out(Me.Handle, True)
+    End Sub
+
+    Private Function SHA1(ByVal str As String) As String
+        Dim byteResult() As Byte = Encoding.UTF8.GetBytes(str)
+        byteResult = sha1o.ComputeHash(byteResult)
+        Dim lpLoop As Integer
+        Dim lpAns As String = ""
+        For lpLoop = 0 To byteResult.Length - 1
+            lpAns += byteResult(lpLoop).ToString("x2")
+        Next
+        Return lpAns
+    End Function
+
+    Private Sub u1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles u1.GotFocus
+        With u1
+            If .Text = get_translation("E-mail address") Then
+                .Text = ""
+                .ForeColor = Drawing.SystemColors.WindowText
+            End If
+        End With
+    End Sub
+
+    Private Sub u1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles u1.LostFocus
+        With u1
+            If .Text = "" OrElse .Text = get_translation("E-mail address") Then
+                .Text = get_translation("E-mail address")
+                .ForeColor = Drawing.SystemColors.ControlLight
+            End If
+        End With
+    End Sub
+
+    Private Sub u2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles u2.GotFocus
+        With u2
+            If .Text = get_translation("Password") Then
+                .Text = ""
+                .ForeColor = Drawing.SystemColors.WindowText
+            End If
+        End With
+    End Sub
+
+    Private Sub u2_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles u2.LostFocus
+        With u2
+            If .Text = "" OrElse .Text = get_translation("Password") Then
+                .Text = get_translation("Password")
+                .ForeColor = Drawing.SystemColors.ControlLight
+            End If
+        End With
+    End Sub
+
+    Protected Overrides Sub OnShown(ByVal e As System.EventArgs)
+        Me.MaximumSize = Me.Size
+        Me.MinimumSize = Me.Size
+        MyBase.OnShown(e)
+    End Sub
+
+    Protected Overrides Sub OnFormClosing(ByVal e As System.Windows.Forms.FormClosingEventArgs)
+        MyBase.OnFormClosing(e)
+    End Sub
+
+    Private Sub lb9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lb9.Click
+        Process.Start("http://accounts.example/Auth/")
+    End Sub
+
+    Private Sub bt2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt2.Click
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+    Private Sub IxratecHelloLogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        Me.MaximumSize = Me.Size
+        Me.MinimumSize = Me.Size
+    End Sub
+
+    Private Sub b1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b1.Click
+        Dim tx2 As String = u2.Text
+        If u2.Text = get_translation("Password") Then
+            MsgBox(get_translation("Password format not accepted."), MsgBoxStyle.Exclamation, get_translation("Invalid password format"))
+            tx2 = Nothing
+            Exit Sub
+        End If
+        Dim tx1 As String = u1.Text
+        If tx1 = get_translation("E-mail address") OrElse tx1.IndexOf("@") < 2 Then
+            MsgBox(get_translation("E-mail address format not accepted."), MsgBoxStyle.Exclamation, get_translation("Invalid e-mail format"))
+            tx1 = Nothing
+            tx2 = Nothing
+            Exit Sub
+        End If
+        Try
+            database.setValue("nid", SHA1(tx1 + tx2))
+            database.save()
+            Me.DialogResult = Windows.Forms.DialogResult.Yes
+            Me.Close()
+        Catch ex As Exception
+            MsgBox(get_translation("Couldn't generate key."), MsgBoxStyle.Critical, get_translation("Key generation failed"))
+        End Try
+        tx1 = Nothing
+        tx2 = Nothing
+    End Sub
+End Class

@@ -1,0 +1,390 @@
+Public Class ncenter
+    Private Const total_time_ok As Integer = 1000
+    Private Const total_time_prepare As Integer = 1000
+    Private Const total_time_action As Integer = 300
+    Private Const total_time_cool_off As Integer = 200
+    Private Const total_time As Integer = 2500
+
+    Private Const total_ticks As Integer = 62
+    Private Const total_ticks_prepare As Integer = 25
+    Private Const total_ticks_action As Integer = 50
+    Private Const total_ticks_cool_off As Integer = 57
+
+    Private ticks As Integer
+    Private is_thread, working As Boolean
+
+    Private safe_save_loaded_effects As MethodInvoker = AddressOf save_loaded_effects
+    Private safe_progress_update As MethodInvoker = AddressOf progress_update
+    Private safe_progress_change_state As New deg_progress_change_state(AddressOf progress_change_state)
+    Private safe_progress_hide As MethodInvoker = AddressOf progress_hide
+
+    Private Delegate Sub deg_progress_change_state(ByVal state As zenderio.Controls.ProgressBar.state)
+
+    Protected Overrides ReadOnly Property CreateParams() As CreateParams
+        Get
+            On Error Resume Next
+            Dim cp As CreateParams = MyBase.CreateParams
+            ' Adds one extended window style bit on top of the base styles. CreateParams is read
+            ' when the handle is created, so changing this later has no effect on an existing
+            ' window.
+            cp.ExStyle = cp.ExStyle Or &H80000
+            Return cp
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Jelly excludes kinetic, kinesis and fade inactive. Those are cleared and disabled while rb5
+    ''' is checked.
+    ''' </summary>
+    Private Sub rb5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb5.CheckedChanged
+        Try
+            Dim state As Boolean = Not rb5.Checked
+            Me.cb2.Enabled = state
+            Me.cb3.Enabled = state
+            If Not state Then
+                Me.cb2.Checked = False
+                Me.cb3.Checked = False
+                ' Radio buttons are exclusive within their parent panel. Checking rb8, the none
+                ' option in fp1, clears rb2.
+                If Me.rb2.Checked Then Me.rb8.Checked = True
+                Me.rb2.Enabled = False
+            Else
+                Me.rb2.Enabled = True
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub rb2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb2.CheckedChanged
+        Try
+            Dim state As Boolean = Not rb2.Checked
+            ' Checking rb9, the none option in fp2, clears rb5.
+            If Not state AndAlso Me.rb5.Checked Then Me.rb9.Checked = True
+            Me.rb5.Enabled = state
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' While cb6 is checked, cb3 is disabled. cb6 is a RadioButton in fp2, so checking it also
+    ''' clears rb1, rb5 and rb9.
+    ''' </summary>
+    Private Sub cb6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb6.CheckedChanged
+        Try
+            Dim is_warp As Boolean = Not cb6.Checked
+            If is_warp Then Me.cb3.Checked = False
+            Me.cb3.Enabled = is_warp
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' While cb3 is checked, cb6 is disabled.
+    ''' </summary>
+    Private Sub cb3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb3.CheckedChanged
+        Try
+            Dim is_kinetic As Boolean = Not cb3.Checked
+            If is_kinetic Then Me.cb6.Checked = False
+            Me.cb6.Enabled = is_kinetic
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Friend Sub update_translation()
+        Me.Text = nlib.get_translation("Ixratec Center")
+
+        With Me.tt1
+            .SetToolTip(Me.b_sync, nlib.get_translation("Sync content"))
+            .SetToolTip(Me.b_more, nlib.get_translation("More"))
+            .SetToolTip(Me.b_engine, nlib.get_translation("Emergency mode"))
+            .SetToolTip(Me.pb1, nlib.get_translation("Reload progress"))
+
+            Me.menustrip_other_development_force_emergency_mode.Text = nlib.get_translation("Force emergency mode")
+            Me.menustrip_other_change.Text = nlib.get_translation("Change")
+            Me.menustrip_other_event_detection.Text = nlib.get_translation("Events detection")
+            Me.menustrip_other_change_color.Text = nlib.get_translation("Effects default color")
+            Me.menustrip_other_change_account.Text = nlib.get_translation("Account")
+        End With
+
+        Me.b_engine.note = nlib.get_translation("emergency!")
+    End Sub
+
+    ''' <summary>
+    ''' With no stored "ef" list, the designer defaults stay: the none option is selected in each
+    ''' row.
+    ''' </summary>
+    Private Sub update_loaded_effects()
+        working = True
+        Dim l As neffects.effects_available()
+        Try
+            l = nlib.database.getValueIntegerArray("ef", Nothing)
+            If l IsNot Nothing Then
+                Me.rb2.Checked = l.Contains(neffects.effects_available.being_activated_fade_inactive)
+                Me.rb3.Checked = l.Contains(neffects.effects_available.being_activated_or_moved_or_sized_focus)
+                Me.cb5.Checked = l.Contains(neffects.effects_available.being_activated_bounce)
+                Me.cb4.Checked = l.Contains(neffects.effects_available.being_activated_window_shift)
+                Me.rb1.Checked = l.Contains(neffects.effects_available.move_and_resize_fade)
+                Me.cb3.Checked = l.Contains(neffects.effects_available.move_and_resize_kinetic)
+                Me.cb2.Checked = l.Contains(neffects.effects_available.move_and_resize_kinesis)
+                Me.rb5.Checked = l.Contains(neffects.effects_available.move_and_resize_jelly_windows)
+                Me.cb1.Checked = l.Contains(neffects.effects_available.move_and_resize_pixidust)
+                Me.cb6.Checked = l.Contains(neffects.effects_available.move_and_resize_warp)
+                ' In emergency mode the visibility effects are neither loaded nor saved, so a save
+                ' in that mode drops them from the stored list.
+                If Not nlib.is_emergency_mode Then
+                    Me.rb4.Checked = l.Contains(neffects.effects_available.visibility_fade)
+                    Me.rb6.Checked = l.Contains(neffects.effects_available.visibility_fade_aurora)
+                End If
+            End If
+        Catch
+        Finally
+            working = False
+            l = Nothing
+        End Try
+    End Sub
+
+    Private Sub save_loaded_effects()
+        Dim l As New List(Of neffects.effects_available)
+        working = True
+        Dim loaded As neffects.effects_available()
+        Try
+            If Me.rb2.Checked Then l.Add(neffects.effects_available.being_activated_fade_inactive)
+            If Me.rb3.Checked Then l.Add(neffects.effects_available.being_activated_or_moved_or_sized_focus)
+            If Me.cb5.Checked Then l.Add(neffects.effects_available.being_activated_bounce)
+            If Me.cb4.Checked Then l.Add(neffects.effects_available.being_activated_window_shift)
+            If Me.rb1.Checked Then l.Add(neffects.effects_available.move_and_resize_fade)
+            If Me.cb3.Checked Then l.Add(neffects.effects_available.move_and_resize_kinetic)
+            If Me.cb2.Checked Then l.Add(neffects.effects_available.move_and_resize_kinesis)
+            If Me.rb5.Checked Then l.Add(neffects.effects_available.move_and_resize_jelly_windows)
+            If Me.cb1.Checked Then l.Add(neffects.effects_available.move_and_resize_pixidust)
+            If Me.cb6.Checked Then l.Add(neffects.effects_available.move_and_resize_warp)
+            If Not nlib.is_emergency_mode Then
+                If Me.rb4.Checked Then l.Add(neffects.effects_available.visibility_fade)
+                If Me.rb6.Checked Then l.Add(neffects.effects_available.visibility_fade_aurora)
+            End If
+
+            ' The list is written and saved before the owner reloads effects. If Owner is not an
+            ' ncore, the cast fails after the data is already stored, and the error is swallowed.
+            loaded = l.ToArray
+            nlib.database.setValueIntegerArray("ef", loaded)
+            nlib.database.save()
+
+            DirectCast(Me.Owner, ncore).load_effects()
+        Catch
+        Finally
+            working = False
+            l = Nothing
+            loaded = Nothing
+        End Try
+    End Sub
+
+    Private Sub update_event_handlers_helper(ByVal panel As Control)
+        Dim cntrl As Control
+        Try
+            For Each cntrl In panel.Controls
+                If TypeOf cntrl Is RadioButton Then
+                    AddHandler DirectCast(cntrl, RadioButton).CheckedChanged, AddressOf update_start
+                ElseIf TypeOf cntrl Is CheckBox Then
+                    AddHandler DirectCast(cntrl, CheckBox).CheckedChanged, AddressOf update_start
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub update_event_handlers()
+        Me.update_event_handlers_helper(Me.fp1)
+        Me.update_event_handlers_helper(Me.fp2)
+        Me.update_event_handlers_helper(Me.fp3)
+    End Sub
+
+    Private Sub progress_change_state(ByVal state As zenderio.Controls.ProgressBar.state)
+        Me.pb1.SetProgressState(state)
+    End Sub
+
+    Private Sub progress_hide()
+        With Me.pb1
+            .Visible = False
+        End With
+        ' Cleared only here, so closing stays blocked until the bar has finished.
+        is_thread = False
+    End Sub
+
+    Private Sub progress_update()
+        With Me.pb1
+            .Value = ticks
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Runs on the worker thread and sleeps 40 ms per tick. Yellow starts at tick 25 (25 x 40 =
+    ''' 1000 ms), the save and red at tick 50 (2000 ms), green again at tick 57 (2280 ms), and the
+    ''' bar hides at tick 62 (2480 ms). Invoke is synchronous, so the worker waits while the save
+    ''' runs on the UI thread.
+    ''' </summary>
+    Private Sub progress_thread()
+        Do Until ticks = total_ticks
+            ticks += 1
+            Me.Invoke(Me.safe_progress_update)
+            Select Case ticks
+                Case total_ticks_prepare
+                    Me.Invoke(Me.safe_progress_change_state, zenderio.Controls.ProgressBar.state.paused_yellow)
+                Case total_ticks_action
+                    Me.Invoke(Me.safe_progress_change_state, zenderio.Controls.ProgressBar.state.error_red)
+                    Me.Invoke(Me.safe_save_loaded_effects)
+                Case total_ticks_cool_off
+                    Me.Invoke(Me.safe_progress_change_state, zenderio.Controls.ProgressBar.state.normal_green)
+                Case total_ticks
+                    Me.Invoke(Me.safe_progress_hide)
+            End Select
+            System.Threading.Thread.Sleep(40)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Shared handler for every option in fp1, fp2 and fp3. Each change sets ticks back to 0, so
+    ''' the save only happens 50 quiet ticks after the last change. A second worker is never started
+    ''' while is_thread is set.
+    ''' </summary>
+    Private Sub update_start(sender As System.Object, e As System.EventArgs)
+        ' Setting Checked in code raises CheckedChanged too. This flag keeps loading and saving
+        ' from starting a new countdown.
+        If Me.working Then Exit Sub
+        ticks = 0
+        If Me.is_thread Then
+            progress_change_state(zenderio.Controls.ProgressBar.state.normal_green)
+        Else
+            ' Set before the thread starts, so a change that arrives meanwhile only resets ticks.
+            is_thread = True
+
+            With Me.pb1
+                .Maximum = total_ticks
+                .SetProgressState(zenderio.Controls.ProgressBar.state.normal_green)
+                .Value = 0
+                .Visible = True
+            End With
+
+            With New System.Threading.Thread(AddressOf progress_thread)
+                ' A background thread does not keep the process alive on exit.
+                .IsBackground = True
+                .Priority = Threading.ThreadPriority.Lowest
+                .SetApartmentState(Threading.ApartmentState.STA)
+                .Start()
+            End With
+        End If
+    End Sub
+
+    Private Sub ncenter_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+        Try
+            update_event_handlers()
+            update_loaded_effects()
+
+            ' The visibility row cannot be edited in emergency mode.
+            If nlib.is_emergency_mode Then
+                Me.b_engine.Visible = True
+                Me.fp3.Enabled = False
+            End If
+
+            Me.menustrip_other_development_force_emergency_mode.Checked = nlib.database.getValueBoolean("fem", False)
+
+            If Not Me.DesignMode Then
+                ' Minimum client width is 600. Minimum client height is the bottom bar plus the
+                ' first row (32 + 86 = 118), and the frame size is added to both.
+                Me.MinimumSize = New System.Drawing.Size(600 + (Me.Width - Me.ClientSize.Width), Me.lpnl.Height + Me.fp1.Height + (Me.Height - Me.ClientSize.Height))
+                update_translation()
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub New()
+        InitializeComponent()
+        SetStyle(ControlStyles.OptimizedDoubleBuffer, True)
+        UpdateStyles()
+    End Sub
+
+    Private Sub ncenter_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        Me.Visible = False
+        Me.Visible = True
+        nlib.fade_in(Me.Handle, False)
+    End Sub
+
+    Private Sub ncenter_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Closing is refused while the countdown runs. The worker still calls Invoke on this form,
+        ' and the pending save would be lost.
+        If is_thread Then
+            MsgBox(nlib.get_translation("Application is currently busy, please wait."), MsgBoxStyle.Exclamation, nlib.get_translation("Works in progress"))
+            e.Cancel = True
+        Else
+            nlib.fade_out(Me.Handle, True)
+            Me.Visible = False
+        End If
+    End Sub
+
+    Private Sub nsync_Click(sender As System.Object, e As System.EventArgs) Handles b_sync.Click
+        nsync.ShowDialog()
+    End Sub
+
+    Private Sub b_more_Click(sender As System.Object, e As System.EventArgs) Handles b_more.Click
+        Try : Me.menu_other.Show(Me.b_more, New System.Drawing.Point(12, 12))
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub menustrip_other_change_account_Click(sender As System.Object, e As System.EventArgs) Handles menustrip_other_change_account.Click
+        Try
+            Using a As New IxratecHelloLogin()
+                a.ShowDialog()
+            End Using
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub menustrip_other_change_color_Click(sender As Object, e As System.EventArgs) Handles menustrip_other_change_color.Click
+        Try
+            Using cd As New System.Windows.Forms.ColorDialog()
+                With cd
+                    .AnyColor = True
+                    .Color = nlib.system_related.color
+                    .SolidColorOnly = True
+                    ' Cancelling while a custom color is active counts as a reset: the stored
+                    ' "clr" value is dropped and the system color is used again.
+                    If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+                        nlib.use_custom_color = True
+                        nlib.system_related.change_color(.Color)
+                    ElseIf nlib.use_custom_color Then
+                        With nlib.database
+                            .dropValue("clr")
+                            .save()
+                        End With
+                        nlib.use_custom_color = False
+                        nlib.system_related.update_color(True)
+                    End If
+                End With
+            End Using
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub menustrip_other_force_emergency_mode_Click(sender As Object, e As System.EventArgs) Handles menustrip_other_development_force_emergency_mode.Click
+        Try
+            ' Toggles the stored "fem" flag, which is saved as its string form. This form does not
+            ' apply the change, so a restart is required.
+            Dim tmp As Boolean = Not nlib.database.getValueBoolean("fem", False)
+            With nlib.database
+                .setValue("fem", CStr(tmp))
+                .save()
+            End With
+            Me.menustrip_other_development_force_emergency_mode.Checked = tmp
+            tmp = Nothing
+            MsgBox(nlib.get_translation("Changes will be applied after application restart."), MsgBoxStyle.Information, nlib.get_translation("Application restart required."))
+        Catch ex As Exception
+            MsgBox(nlib.get_translation("Error occured preventing application from changing settings."), MsgBoxStyle.Exclamation, nlib.get_translation("Settings could not be changed"))
+        End Try
+    End Sub
+
+    Private Sub b_engine_Click(sender As Object, e As System.EventArgs) Handles b_engine.Click
+        nlib.emergency_mode_information(False)
+    End Sub
+
+End Class
