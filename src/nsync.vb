@@ -1,0 +1,2 @@
+Public Class nsync
+End Class
