@@ -39,6 +39,18 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://accounts.example/Sync/")>  _
+        Public Property sync_service() As String
+            Get
+                Return CType(Me("sync_service"),String)
+            End Get
+            Set
+                Me("sync_service") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
