@@ -153,60 +153,68 @@ Public Class ncore
 
 #Region "effects"
     ''' <summary>
-    ''' Rebuilds the loaded effects from the stored "ef" list. An effect that cannot be created
-    ''' (jelly, warp and focus need WPF) is skipped.
+    ''' Each effect's class. Every creation is a lambda of its own, so an effect whose class cannot
+    ''' load (jelly, warp and focus need WPF) fails alone, inside load_effects' Try.
+    ''' </summary>
+    Private Shared ReadOnly effect_classes As New Dictionary(Of effects_available, Func(Of type_effect)) From {
+        {effects_available.visibility_fade, Function() New effect_visibility_fade},
+        {effects_available.visibility_fade_aurora, Function() New effect_visibility_fade_aurora},
+        {effects_available.move_and_resize_fade, Function() New effect_move_and_resize_fade},
+        {effects_available.move_and_resize_pixidust, Function() New effect_move_and_resize_pixidust},
+        {effects_available.move_and_resize_kinesis, Function() New effect_move_and_resize_kinesis},
+        {effects_available.move_and_resize_kinetic, Function() New effect_move_and_resize_kinetic},
+        {effects_available.move_and_resize_warp, Function() New effect_move_and_resize_warp},
+        {effects_available.move_and_resize_jelly_windows, Function() New effect_move_and_resize_jelly_windows},
+        {effects_available.being_activated_window_shift, Function() New effect_being_activated_window_shift},
+        {effects_available.being_activated_fade_inactive, Function() New effect_being_activated_fade_inactive},
+        {effects_available.being_activated_bounce, Function() New effect_being_activated_bounce},
+        {effects_available.being_activated_or_moved_or_sized_focus, Function() New effect_being_activated_or_moved_or_sized_focus},
+        {effects_available.being_activated_or_moved_or_sized_focus_helper, Function() New effect_being_activated_or_moved_or_sized_focus_helper}
+    }
+
+    ''' <summary>
+    ''' Rebuilds the loaded effects from the stored "ef" list; visibility effects only outside
+    ''' emergency mode. An effect that cannot be created is skipped.
     ''' </summary>
     Friend Sub load_effects()
-        Dim moving As New List(Of type_effect_moving_or_sizing)
-        Dim activated As New List(Of type_effect_being_activated)
-        Dim visibility As New List(Of type_effect_visibility_changed)
+        Dim effects As New List(Of type_effect)
         Dim focus As Boolean
         For Each value As Integer In If(database.getValueIntegerArray("ef", Nothing), New Integer() {})
+            Dim available As effects_available = CType(value, effects_available)
+            If is_emergency_mode AndAlso (available = effects_available.visibility_fade OrElse available = effects_available.visibility_fade_aurora) Then Continue For
             Try
-                Select Case CType(value, effects_available)
-                    Case effects_available.visibility_fade
-                        If Not is_emergency_mode Then visibility.Add(New effect_visibility_fade)
-                    Case effects_available.visibility_fade_aurora
-                        If Not is_emergency_mode Then visibility.Add(New effect_visibility_fade_aurora)
-                    Case effects_available.move_and_resize_fade
-                        moving.Add(New effect_move_and_resize_fade)
-                    Case effects_available.move_and_resize_pixidust
-                        moving.Add(New effect_move_and_resize_pixidust)
-                    Case effects_available.move_and_resize_kinesis
-                        moving.Add(New effect_move_and_resize_kinesis)
-                    Case effects_available.move_and_resize_kinetic
-                        moving.Add(New effect_move_and_resize_kinetic)
-                    Case effects_available.move_and_resize_warp
-                        moving.Add(New effect_move_and_resize_warp)
-                    Case effects_available.move_and_resize_jelly_windows
-                        moving.Add(New effect_move_and_resize_jelly_windows)
-                    Case effects_available.being_activated_window_shift
-                        activated.Add(New effect_being_activated_window_shift)
-                    Case effects_available.being_activated_fade_inactive
-                        activated.Add(New effect_being_activated_fade_inactive)
-                    Case effects_available.being_activated_bounce
-                        activated.Add(New effect_being_activated_bounce)
-                    Case effects_available.being_activated_or_moved_or_sized_focus
-                        activated.Add(New effect_being_activated_or_moved_or_sized_focus)
-                        focus = True
-                        moving.Add(New effect_being_activated_or_moved_or_sized_focus_helper)
-                End Select
+                effects.Add(effect_classes(available)())
+                If available = effects_available.being_activated_or_moved_or_sized_focus Then
+                    focus = True
+                    ' Focus follows moves and sizes through its helper.
+                    effects.Add(effect_classes(effects_available.being_activated_or_moved_or_sized_focus_helper)())
+                End If
             Catch ex As Exception
             End Try
         Next
-        ' The focus highlight is one shared window: it closes when focus is no longer chosen.
-        If Not focus AndAlso effect_being_activated_or_moved_or_sized_focus.helper IsNot Nothing Then
+        If Not focus Then
             Try
-                effect_being_activated_or_moved_or_sized_focus.helper.request_close()
+                close_focus()
             Catch ex As Exception
             End Try
-            effect_being_activated_or_moved_or_sized_focus.helper = Nothing
-            effect_being_activated_or_moved_or_sized_focus.visible = False
         End If
         ' The lists are swapped whole, so an event being handled meanwhile keeps the old ones.
-        effects_moving = moving
-        effects_activated = activated
-        effects_visibility = visibility
+        effects_moving = effects.OfType(Of type_effect_moving_or_sizing).ToList()
+        effects_activated = effects.OfType(Of type_effect_being_activated).ToList()
+        effects_visibility = effects.OfType(Of type_effect_visibility_changed).ToList()
+    End Sub
+
+    ''' <summary>
+    ''' Closes the shared focus highlight once focus is no longer loaded. Kept apart from
+    ''' load_effects because it touches a WPF window.
+    ''' </summary>
+    Private Shared Sub close_focus()
+        If effect_being_activated_or_moved_or_sized_focus.helper IsNot Nothing Then
+            effect_being_activated_or_moved_or_sized_focus.helper.request_close()
+            effect_being_activated_or_moved_or_sized_focus.helper = Nothing
+            effect_being_activated_or_moved_or_sized_focus.visible = False
+            effect_being_activated_or_moved_or_sized_focus.active = IntPtr.Zero
+        End If
     End Sub
 #End Region
 
