@@ -292,9 +292,9 @@ Public Class ncore
             Case EVENT_SYSTEM_MOVESIZEEND
                 move_ended(get_window(handle))
             Case EVENT_OBJECT_SHOW
-                shown(handle)
+                window_shown(handle)
             Case EVENT_OBJECT_HIDE
-                hidden(get_window(handle))
+                window_hidden(get_window(handle))
         End Select
     End Sub
 
@@ -373,7 +373,7 @@ Public Class ncore
     ''' <summary>
     ''' A window being shown is made transparent first, so the visibility effects fade it in.
     ''' </summary>
-    Private Sub shown(ByVal handle As IntPtr)
+    Private Sub window_shown(ByVal handle As IntPtr)
         Dim window As window_information = Nothing
         SyncLock window_list
             If Not window_list.TryGetValue(handle, window) Then
@@ -405,7 +405,7 @@ Public Class ncore
     ''' <summary>
     ''' The visibility effects fade the window out; this waits as long as the longest of them asks.
     ''' </summary>
-    Private Sub hidden(ByVal window As window_information)
+    Private Sub window_hidden(ByVal window As window_information)
         Dim wait As Integer
         For Each effect In effects_visibility
             Try
