@@ -83,8 +83,9 @@ Public Class nsync
             nlib.use_custom_color = True
             nlib.system_related.change_color(Color.FromArgb(CInt(clr)))
         End If
+        ' Sync runs from the Center, whose owner is the running ncore.
         For Each f As Form In Application.OpenForms
-            If TypeOf f Is ncore Then DirectCast(f, ncore).load_effects()
+            If TypeOf f Is ncenter AndAlso TypeOf f.Owner Is ncore Then DirectCast(f.Owner, ncore).load_effects()
         Next
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()

@@ -9,6 +9,7 @@ Friend Module ui
     Private ReadOnly work As New BlockingCollection(Of Action)
     Private ReadOnly worker As Thread = start_worker()
     Private ReadOnly answers As New List(Of Windows.Forms.Timer)
+    Private ReadOnly cores As New List(Of ncore)
 
     Private Function start_worker() As Thread
         Dim t As New Thread(Sub()
@@ -42,6 +43,11 @@ Friend Module ui
                                  timer.Dispose()
                              Next
                              answers.Clear()
+                             ' A core left by a failed test would still receive the hooks' events.
+                             For Each core As ncore In cores
+                                 stop_core(core)
+                             Next
+                             cores.Clear()
                              For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                  f.Dispose()
                              Next
@@ -130,6 +136,7 @@ Friend Module ui
                    End With
                End Sub)
         Dim core As New ncore
+        cores.Add(core)
         core.Show()
         pump(50)
         Return core
