@@ -298,16 +298,23 @@ Public Class ncore
         End Select
     End Sub
 
+    ''' <summary>
+    ''' Hands an event to each effect; one failing effect does not stop the others.
+    ''' </summary>
+    Private Shared Sub each_effect(Of T)(ByVal effects As List(Of T), ByVal call_effect As Action(Of T))
+        For Each effect As T In effects
+            Try
+                call_effect(effect)
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
+
     Private Sub move_started(ByVal window As window_information)
         moving_handle = window.handle
         moving_start = window.position
         moving_previous = window.position
-        For Each effect In effects_moving
-            Try
-                effect.start_changing(window)
-            Catch ex As Exception
-            End Try
-        Next
+        each_effect(effects_moving, Sub(effect) effect.start_changing(window))
     End Sub
 
     ''' <summary>
@@ -318,19 +325,14 @@ Public Class ncore
         GetWindowRect(window.handle, position)
         SyncLock window_list
             previous = window.position
-            If position.Left = previous.Left AndAlso position.Top = previous.Top AndAlso position.Right = previous.Right AndAlso position.Bottom = previous.Bottom Then Exit Sub
+            If position.Equals(previous) Then Exit Sub
             window.position = position
         End SyncLock
         window.state = read_state(window.handle)
         If is_window_moving(window.handle) Then
             Dim size As Boolean = position.Width <> previous.Width OrElse position.Height <> previous.Height
             moving_previous = previous
-            For Each effect In effects_moving
-                Try
-                    effect.changing(window, previous, size)
-                Catch ex As Exception
-                End Try
-            Next
+            each_effect(effects_moving, Sub(effect) effect.changing(window, previous, size))
         End If
     End Sub
 
@@ -338,12 +340,7 @@ Public Class ncore
         If Not is_window_moving(window.handle) Then Exit Sub
         Dim previous As Rect = moving_previous
         Dim size As Boolean = window.position.Width <> moving_start.Width OrElse window.position.Height <> moving_start.Height
-        For Each effect In effects_moving
-            Try
-                effect.stopped_changing(window, previous, size)
-            Catch ex As Exception
-            End Try
-        Next
+        each_effect(effects_moving, Sub(effect) effect.stopped_changing(window, previous, size))
         moving_handle = IntPtr.Zero
     End Sub
 
@@ -353,19 +350,9 @@ Public Class ncore
     Private Sub foreground_changed(ByVal window As window_information)
         Dim previous As window_information = previous_foreground
         If window IsNot Nothing Then
-            For Each effect In effects_activated
-                Try
-                    effect.activated(window, previous)
-                Catch ex As Exception
-                End Try
-            Next
+            each_effect(effects_activated, Sub(effect) effect.activated(window, previous))
         Else
-            For Each effect In effects_activated
-                Try
-                    effect.lost_focus(previous)
-                Catch ex As Exception
-                End Try
-            Next
+            each_effect(effects_activated, Sub(effect) effect.lost_focus(previous))
         End If
         previous_foreground = window
     End Sub
@@ -394,12 +381,7 @@ Public Class ncore
             set_transparent(handle, 1)
             window.opacity = 1
         End If
-        For Each effect In effects
-            Try
-                effect.show(window)
-            Catch ex As Exception
-            End Try
-        Next
+        each_effect(effects, Sub(effect) effect.show(window))
     End Sub
 
     ''' <summary>
@@ -407,12 +389,7 @@ Public Class ncore
     ''' </summary>
     Private Sub window_hidden(ByVal window As window_information)
         Dim wait As Integer
-        For Each effect In effects_visibility
-            Try
-                wait = Math.Max(wait, effect.hid(window))
-            Catch ex As Exception
-            End Try
-        Next
+        each_effect(effects_visibility, Sub(effect) wait = Math.Max(wait, effect.hid(window)))
         If wait > 0 Then Threading.Thread.Sleep(wait)
         window.visible = False
     End Sub

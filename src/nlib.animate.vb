@@ -211,6 +211,10 @@ Partial Friend Module nlib
                 End Sub
             End Class
 
+            Private Shared Function segment(ByVal handle As IntPtr, ByVal left As Integer, ByVal top As Integer, ByVal offset_x As Integer, ByVal offset_y As Integer, ByVal curve As bezier_curve, ByVal [step] As Double) As animation
+                Return New position_animation With {.handle = handle, .left = left, .top = top, .offset_x = offset_x, .offset_y = offset_y, .curve = curve, .step = [step]}
+            End Function
+
             ''' <summary>
             ''' Moves the window from (left, top) by the offsets along curve, replacing whatever
             ''' runs or waits for that window.
@@ -218,7 +222,7 @@ Partial Friend Module nlib
             Friend Sub add(ByVal handle As IntPtr, ByVal left As Integer, ByVal top As Integer, ByVal offset_x As Integer, ByVal offset_y As Integer, ByVal curve As bezier_curve, ByVal [step] As Double)
                 SyncLock running
                     queued.Remove(handle)
-                    run(New position_animation With {.handle = handle, .left = left, .top = top, .offset_x = offset_x, .offset_y = offset_y, .curve = curve, .step = [step]})
+                    run(segment(handle, left, top, offset_x, offset_y, curve, [step]))
                 End SyncLock
             End Sub
 
@@ -232,7 +236,7 @@ Partial Friend Module nlib
                         segments = New Queue(Of animation)
                         queued.Add(handle, segments)
                     End If
-                    segments.Enqueue(New position_animation With {.handle = handle, .left = left, .top = top, .offset_x = offset_x, .offset_y = offset_y, .curve = curve, .step = [step]})
+                    segments.Enqueue(segment(handle, left, top, offset_x, offset_y, curve, [step]))
                 End SyncLock
             End Sub
 

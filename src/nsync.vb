@@ -74,9 +74,11 @@ Public Class nsync
         Dim clr As String = Nothing
         For Each line As String In answer.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
             Dim i As Integer = line.IndexOf("="c)
-            If i <= 0 OrElse Not sync_names.Contains(line.Substring(0, i)) Then Continue For
-            nlib.database.setValue(line.Substring(0, i), line.Substring(i + 1))
-            If line.Substring(0, i) = "clr" Then clr = line.Substring(i + 1)
+            If i <= 0 Then Continue For
+            Dim name As String = line.Substring(0, i), value As String = line.Substring(i + 1)
+            If Not sync_names.Contains(name) Then Continue For
+            nlib.database.setValue(name, value)
+            If name = "clr" Then clr = value
         Next
         nlib.database.save()
         If clr IsNot Nothing Then
