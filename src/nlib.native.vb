@@ -31,7 +31,6 @@ Partial Friend Module nlib
     Friend Declare Function IsWindowVisible Lib "user32" (ByVal hWnd As IntPtr) As Boolean
     Friend Declare Function IsIconic Lib "user32" (ByVal hWnd As IntPtr) As Boolean
     Friend Declare Function IsZoomed Lib "user32" (ByVal hWnd As IntPtr) As Boolean
-    Friend Declare Function GetForegroundWindow Lib "user32" () As IntPtr
     Friend Declare Function GetAncestor Lib "user32" (ByVal hwnd As IntPtr, ByVal gaFlags As Integer) As IntPtr
     Friend Declare Function GetWindowThreadProcessId Lib "user32" (ByVal hWnd As IntPtr, ByRef lpdwProcessId As Integer) As Integer
     Friend Declare Auto Function FindWindow Lib "user32" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr

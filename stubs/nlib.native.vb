@@ -17,11 +17,9 @@ Partial Friend Module nlib
 
     ''' <summary>
     ''' The stand-in desktop's state: the table of windows (also locked for the hooks and the
-    ''' z-order), the z-order (first = top), the foreground window and the WinEvent hooks.
+    ''' z-order), the z-order (first = top) and the WinEvent hooks.
     ''' </summary>
     Private Class desktop
-        Friend Const EVENT_SYSTEM_FOREGROUND As Integer = 3
-        Friend Const EVENT_OBJECT_CREATE As Integer = &H8000
         Friend Const EVENT_OBJECT_DESTROY As Integer = &H8001
         Friend Const EVENT_OBJECT_SHOW As Integer = &H8002
         Friend Const EVENT_OBJECT_HIDE As Integer = &H8003
@@ -39,8 +37,6 @@ Partial Friend Module nlib
             Public state As window_state
             ''' <summary>A handle of this process (a form or other control), not another process's window.</summary>
             Public own As Boolean
-            ''' <summary>The last wParam sent, per message.</summary>
-            Public messages As New Dictionary(Of Integer, IntPtr)
         End Class
 
         Friend Class hook
@@ -53,7 +49,6 @@ Partial Friend Module nlib
         Friend Shared ReadOnly windows As New Dictionary(Of IntPtr, window)
         Friend Shared ReadOnly z_order As New List(Of IntPtr)
         Friend Shared ReadOnly hooks As New Dictionary(Of IntPtr, hook)
-        Friend Shared foreground As IntPtr
         Private Shared last_handle As Integer = &H10000
         Private Shared ReadOnly update_bounds As MethodInfo = GetType(Control).GetMethod("UpdateBounds", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(Integer), GetType(Integer), GetType(Integer), GetType(Integer)}, Nothing)
 
@@ -141,7 +136,7 @@ Partial Friend Module nlib
 #Region "the desktop's user"
     ''' <summary>
     ''' Opens a visible, normal, non-layered top-level window of another process on top of the
-    ''' z-order; raises EVENT_OBJECT_CREATE then EVENT_OBJECT_SHOW.
+    ''' z-order; raises EVENT_OBJECT_SHOW.
     ''' </summary>
     Friend Function open_window(ByVal bounds As Rectangle) As IntPtr
         Dim h As IntPtr = desktop.new_handle()
@@ -149,20 +144,18 @@ Partial Friend Module nlib
             desktop.windows(h) = New desktop.window With {.bounds = New Rect(bounds), .visible = True}
             desktop.z_order.Insert(0, h)
         End SyncLock
-        desktop.raise(desktop.EVENT_OBJECT_CREATE, h)
         desktop.raise(desktop.EVENT_OBJECT_SHOW, h)
         Return h
     End Function
 
     ''' <summary>
-    ''' The user's action on a window: foreground makes it the foreground window, show / hide set
-    ''' its visibility, then the event goes to the hooks; destroy removes the window afterwards.
+    ''' The user's action on a window: show / hide set its visibility, then the event goes to the
+    ''' hooks; destroy removes the window afterwards.
     ''' </summary>
     Friend Sub send_event(ByVal event_type As Integer, ByVal hwnd As IntPtr)
         Dim w As desktop.window = desktop.row(hwnd)
         SyncLock desktop.windows
             Select Case event_type
-                Case desktop.EVENT_SYSTEM_FOREGROUND : desktop.foreground = hwnd
                 Case desktop.EVENT_OBJECT_SHOW : If w IsNot Nothing Then w.visible = True
                 Case desktop.EVENT_OBJECT_HIDE : If w IsNot Nothing Then w.visible = False
             End Select
@@ -172,7 +165,6 @@ Partial Friend Module nlib
             SyncLock desktop.windows
                 desktop.windows.Remove(hwnd)
                 desktop.z_order.Remove(hwnd)
-                If desktop.foreground = hwnd Then desktop.foreground = IntPtr.Zero
             End SyncLock
         End If
     End Sub
@@ -180,38 +172,22 @@ Partial Friend Module nlib
 
 #Region "user32"
     ''' <summary>
-    ''' Moves, sizes, reorders, shows or hides a window. insertAfter: 0 top, 1 bottom, -1 topmost
-    ''' (top), -2 not topmost (left in place), or a window that hWnd goes directly below.
+    ''' Moves, sizes and reorders a window. insertAfter: 0 top, or a window that hWnd goes
+    ''' directly below.
     ''' </summary>
     Friend Function SetWindowPos(ByVal hWnd As IntPtr, ByVal hWndInsertAfter As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal uFlags As Integer) As Boolean
-        Dim w As desktop.window = desktop.row(hWnd)
-        If w Is Nothing Then Return False
-        Dim f As Form = desktop.form_of(hWnd)
-        If (uFlags And &H4) = 0 AndAlso hWndInsertAfter <> New IntPtr(-2) Then
-            If hWndInsertAfter.ToInt64() > 1 Then desktop.row(hWndInsertAfter)
+        If desktop.row(hWnd) Is Nothing Then Return False
+        If (uFlags And &H4) = 0 Then
+            If hWndInsertAfter <> IntPtr.Zero Then desktop.row(hWndInsertAfter)
             SyncLock desktop.windows
                 desktop.z_order.Remove(hWnd)
-                Select Case hWndInsertAfter.ToInt64()
-                    Case 0, -1 : desktop.z_order.Insert(0, hWnd)
-                    Case 1 : desktop.z_order.Add(hWnd)
-                    Case Else : desktop.z_order.Insert(desktop.z_order.IndexOf(hWndInsertAfter) + 1, hWnd)
-                End Select
+                desktop.z_order.Insert(If(hWndInsertAfter = IntPtr.Zero, 0, desktop.z_order.IndexOf(hWndInsertAfter) + 1), hWnd)
             End SyncLock
         End If
         Dim r As Rect = desktop.bounds_of(hWnd)
         If (uFlags And &H2) = 0 Then r = New Rect(X, Y, X + r.Width, Y + r.Height)
         If (uFlags And &H1) = 0 Then r = New Rect(r.Left, r.Top, r.Left + cx, r.Top + cy)
         desktop.set_bounds(hWnd, r)
-        If (uFlags And (&H40 Or &H80)) <> 0 Then
-            Dim show As Boolean = (uFlags And &H40) <> 0
-            If f IsNot Nothing Then
-                f.Visible = show
-            Else
-                SyncLock desktop.windows
-                    w.visible = show
-                End SyncLock
-            End If
-        End If
         Return True
     End Function
 
@@ -349,12 +325,6 @@ Partial Friend Module nlib
         Return w IsNot Nothing AndAlso w.state = window_state.maximized
     End Function
 
-    Friend Function GetForegroundWindow() As IntPtr
-        SyncLock desktop.windows
-            Return desktop.foreground
-        End SyncLock
-    End Function
-
     ''' <summary>
     ''' Every window here is top-level, so it is its own root.
     ''' </summary>
@@ -379,16 +349,7 @@ Partial Friend Module nlib
         Return IntPtr.Zero
     End Function
 
-    ''' <summary>
-    ''' Records the message's wParam in the window's row.
-    ''' </summary>
     Friend Function SendMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
-        Dim w As desktop.window = desktop.row(hWnd)
-        If w IsNot Nothing Then
-            SyncLock desktop.windows
-                w.messages(Msg) = wParam
-            End SyncLock
-        End If
         Return IntPtr.Zero
     End Function
 #End Region
