@@ -143,11 +143,18 @@ Public Class ncore
     End Sub
 
     Private Sub menu_tray_exit_Click(sender As Object, e As EventArgs) Handles menu_tray_exit.Click
+        Close()
+    End Sub
+
+    ''' <summary>
+    ''' Unhooks and hides the tray icon once the close went through: an owned form (the Center
+    ''' during its countdown) may refuse it.
+    ''' </summary>
+    Private Sub ncore_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         For Each hook As IntPtr In hooks
             If hook <> IntPtr.Zero Then UnhookWinEvent(hook)
         Next
         tray.Visible = False
-        Close()
     End Sub
 #End Region
 
@@ -374,6 +381,12 @@ Public Class ncore
         Dim effects As List(Of type_effect_visibility_changed) = effects_visibility
         If effects.Count = 0 Then
             window.visible = True
+            ' A window a visibility effect faded out gets its default opacity back.
+            If window.opacity <> window.default_opacity Then
+                set_transparent(handle, window.default_opacity)
+                window.opacity = window.default_opacity
+                If window.opacity = 255 Then remove_layered(handle)
+            End If
             Exit Sub
         End If
         If window.opacity = window.default_opacity Then

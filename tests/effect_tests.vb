@@ -10,7 +10,9 @@ Public Class effect_tests
     Private Const MOVESIZESTART As Integer = &HA
     Private Const MOVESIZEEND As Integer = &HB
     Private Const DESTROY As Integer = &H8001
+    Private Const SHOW As Integer = &H8002
     Private Const HIDE As Integer = &H8003
+    Private core As ncore
 
     ''' <summary>
     ''' Opens the windows, stores the effect choice as the Center does, starts ncore and runs body
@@ -21,7 +23,7 @@ Public Class effect_tests
         ui.run(Sub()
                    Dim opened As IntPtr() = windows.Select(Function(r) nlib.open_window(r)).ToArray()
                    nlib.database.setValueIntegerArray("ef", {CInt(chosen)})
-                   Dim core As ncore = ui.start_core()
+                   core = ui.start_core()
                    Try
                        body(opened)
                    Finally
@@ -93,6 +95,11 @@ Public Class effect_tests
                                              Assert.InRange(lowest, 1, 50)
                                              nlib.send_event(HIDE, h)
                                              Assert.True(ui.wait_for(Function() alpha(h) = 1))
+                                             ' Shown again with no visibility effect loaded, it gets its alpha back.
+                                             nlib.database.setValueIntegerArray("ef", {})
+                                             core.load_effects()
+                                             nlib.send_event(SHOW, h)
+                                             Assert.True(ui.wait_for(Function() alpha(h) = 255))
                                              nlib.send_event(DESTROY, h)
                                          End Sub)
     End Sub

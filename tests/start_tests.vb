@@ -39,6 +39,16 @@ Public Class start_tests
                                                                       End Sub)
                    core.menu_tray_license.PerformClick()
                    Assert.True(license_shown)
+                   ' A refused Exit (on Windows the Center refuses during its countdown; Mono asks
+                   ' no owned form, so the refusal is made here) leaves the tray and the hooks.
+                   Dim refuse As FormClosingEventHandler = Sub(s, e) e.Cancel = True
+                   AddHandler core.FormClosing, refuse
+                   core.menu_tray_exit.PerformClick()
+                   RemoveHandler core.FormClosing, refuse
+                   Assert.True(core.tray.Visible)
+                   Dim h As IntPtr = nlib.open_window(New Rectangle(10, 10, 100, 100))
+                   Assert.True(ui.wait_for(Function() ncore.window_list.ContainsKey(h)))
+                   nlib.send_event(&H8001, h)
                    core.menu_tray_exit.PerformClick()
                    Assert.True(core.IsDisposed)
                End Sub)
