@@ -383,9 +383,8 @@ Public Class ncore
             window.visible = True
             ' A window a visibility effect faded out gets its default opacity back.
             If window.opacity <> window.default_opacity Then
-                set_transparent(handle, window.default_opacity)
                 window.opacity = window.default_opacity
-                If window.opacity = 255 Then remove_layered(handle)
+                If window.opacity = 255 Then remove_layered(handle) Else set_transparent(handle, window.opacity)
             End If
             Exit Sub
         End If
