@@ -129,8 +129,8 @@ Public Class ncenter
                 Me.rb5.Checked = l.Contains(neffects.effects_available.move_and_resize_jelly_windows)
                 Me.cb1.Checked = l.Contains(neffects.effects_available.move_and_resize_pixidust)
                 Me.cb6.Checked = l.Contains(neffects.effects_available.move_and_resize_warp)
-                ' In emergency mode the visibility effects are neither loaded nor saved, so a save
-                ' in that mode drops them from the stored list.
+                ' In emergency mode the visibility row is not loaded; a save keeps the stored
+                ' visibility effects.
                 If Not nlib.is_emergency_mode Then
                     Me.rb4.Checked = l.Contains(neffects.effects_available.visibility_fade)
                     Me.rb6.Checked = l.Contains(neffects.effects_available.visibility_fade_aurora)
@@ -161,6 +161,8 @@ Public Class ncenter
             If Not nlib.is_emergency_mode Then
                 If Me.rb4.Checked Then l.Add(neffects.effects_available.visibility_fade)
                 If Me.rb6.Checked Then l.Add(neffects.effects_available.visibility_fade_aurora)
+            Else
+                l.AddRange(CType(nlib.database.getValueIntegerArray("ef", {}), neffects.effects_available()).Where(Function(e) e = neffects.effects_available.visibility_fade OrElse e = neffects.effects_available.visibility_fade_aurora))
             End If
 
             ' The list is written and saved before the owner reloads effects. If Owner is not an
@@ -236,6 +238,8 @@ Public Class ncenter
                     Me.Invoke(Me.safe_progress_change_state, zenderio.Controls.ProgressBar.state.normal_green)
                 Case total_ticks
                     Me.Invoke(Me.safe_progress_hide)
+                    ' is_thread is clear now: a change from here on starts a worker of its own.
+                    Exit Do
             End Select
             System.Threading.Thread.Sleep(40)
         Loop

@@ -221,6 +221,7 @@ Friend Module neffects
         End Sub
         Private Sub update_shader()
             Using sd As New shader_aurora
+                If field IsNot Nothing Then field.Dispose()
                 field = New Bitmap(field_width, field_height, PixelFormat.Format32bppPArgb)
                 With sd
                     .color(system_related.color)
@@ -403,18 +404,19 @@ Friend Module neffects
                     End With
                 End Using
             End Using
-            SyncLock starsCount
-                If starsCount.TryGetValue(data.handle, count) Then
-                    count -= 1
-                    If count = 0 Then
-                        SyncLock starsWatch
+            ' Locked in the order changing takes them: starsWatch, then starsCount.
+            SyncLock starsWatch
+                SyncLock starsCount
+                    If starsCount.TryGetValue(data.handle, count) Then
+                        count -= 1
+                        If count = 0 Then
                             starsWatch.Remove(data.handle)
-                        End SyncLock
-                        starsCount.Remove(data.handle)
-                    Else
-                        starsCount(data.handle) = count
+                            starsCount.Remove(data.handle)
+                        Else
+                            starsCount(data.handle) = count
+                        End If
                     End If
-                End If
+                End SyncLock
             End SyncLock
             memory_release()
         End Sub
@@ -1098,7 +1100,7 @@ Friend Module neffects
                     ' the right side. Example: a 1920 px screen with Left = -300 puts the copy at
                     ' 1620.
                     If window.position.Left < bounds.Left Then
-                        ncx = bounds.Right + window.position.Left
+                        ncx = bounds.Right + window.position.Left - bounds.Left
                         ' If fewer than limit pixels remain on screen, the window slides fully off
                         ' and lands flush against the opposite edge. Otherwise it slides back to
                         ' the edge it left.
@@ -1106,11 +1108,11 @@ Friend Module neffects
                             incx = window.position.Right - bounds.Left
                             real_positionX = bounds.Right - window.position.Width
                         Else
-                            incx = bounds.Left + window.position.Left
+                            incx = window.position.Left - bounds.Left
                             real_positionX = bounds.Left
                         End If
                     ElseIf window.position.Right > bounds.Right Then
-                        ncx = window.position.Left - bounds.Right
+                        ncx = bounds.Left + window.position.Left - bounds.Right
                         If bounds.Right < window.position.Left + limit Then
                             real_positionX = bounds.Left
                             incx = window.position.Left - bounds.Right
@@ -1173,13 +1175,13 @@ Friend Module neffects
                             is_thumbnail_hidden = False
                             thumbnail.opacity(default_opacity)
                         End If
-                        thumbnail.set_position(bounds.Right + window.position.Left, window.position.Top)
+                        thumbnail.set_position(bounds.Right + window.position.Left - bounds.Left, window.position.Top)
                     ElseIf window.position.Right > bounds.Right Then
                         If is_thumbnail_hidden Then
                             is_thumbnail_hidden = False
                             thumbnail.opacity(default_opacity)
                         End If
-                        thumbnail.set_position(window.position.Left - bounds.Right, window.position.Top)
+                        thumbnail.set_position(bounds.Left + window.position.Left - bounds.Right, window.position.Top)
                     Else
                         ' When the window is fully on screen the copy is hidden by zero opacity,
                         ' not disposed, so it can reappear without being recreated.
@@ -1203,7 +1205,7 @@ Friend Module neffects
                             End If
                         End With
                     End If
-                    default_opacity = Round(window.opacity / 255)
+                    default_opacity = window.opacity / 255
                     update_data(window)
                 End If
             End If

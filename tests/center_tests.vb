@@ -50,6 +50,15 @@ Public Class center_tests
                                      nlib.database.getValueIntegerArray("ef", Nothing))
                         Assert.Single(loaded(core, "effects_moving").OfType(Of neffects.effect_move_and_resize_pixidust)())
                         Assert.Single(loaded(core, "effects_moving").OfType(Of neffects.effect_move_and_resize_kinesis)())
+                        ' A change just after the bar hides gets one countdown of its own: saved 2 s later.
+                        Dim watch As Stopwatch = Nothing
+                        AddHandler center.pb1.VisibleChanged, Sub()
+                                                                  If watch IsNot Nothing Then Exit Sub
+                                                                  watch = Stopwatch.StartNew()
+                                                                  center.BeginInvoke(Sub() center.cb1.Checked = False)
+                                                              End Sub
+                        Assert.True(ui.wait_for(Function() nlib.database.getValueIntegerArray("ef", Nothing).Length = 1, 5000))
+                        Assert.InRange(watch.ElapsedMilliseconds, 1900, 5000)
                         Assert.True(ui.wait_for(Function() Not center.pb1.Visible))
                         center.Close()
                         Assert.True(center.IsDisposed)

@@ -67,6 +67,7 @@ Public Class start_tests
                    Assert.False(nlib.is_emergency_mode)
                    center.Dispose()
                    ui.stop_core(core)
+                   nlib.database.setValueIntegerArray("ef", {CInt(neffects.effects_available.visibility_fade)})
 
                    core = ui.start_core()
                    Assert.True(nlib.is_emergency_mode)
@@ -78,6 +79,11 @@ Public Class start_tests
                    ui.click(center.b_engine)
                    ui.pump(100)
                    Assert.Contains("emergency mode", text())
+                   ' A change saved there keeps the stored visibility effect.
+                   center.cb1.Checked = True
+                   Assert.True(ui.wait_for(Function() nlib.database.getValueIntegerArray("ef", Nothing).Contains(CInt(neffects.effects_available.move_and_resize_pixidust))))
+                   Assert.Contains(CInt(neffects.effects_available.visibility_fade), nlib.database.getValueIntegerArray("ef", Nothing))
+                   Assert.True(ui.wait_for(Function() Not center.pb1.Visible))
                    ui.stop_core(core)
                End Sub)
     End Sub
