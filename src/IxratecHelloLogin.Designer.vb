@@ -22,158 +22,158 @@ Partial Class IxratecHelloLogin
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.u1 = New System.Windows.Forms.TextBox
-        Me.u2 = New System.Windows.Forms.TextBox
-        Me.b1 = New System.Windows.Forms.Button
-        Me.bt2 = New System.Windows.Forms.Button
-        Me.lb3 = New System.Windows.Forms.Label
-        Me.lb4 = New System.Windows.Forms.Label
-        Me.lb9 = New System.Windows.Forms.Label
+        Me.tb_email = New System.Windows.Forms.TextBox
+        Me.tb_password = New System.Windows.Forms.TextBox
+        Me.b_generate_key = New System.Windows.Forms.Button
+        Me.b_cancel = New System.Windows.Forms.Button
+        Me.lb_email = New System.Windows.Forms.Label
+        Me.lb_password = New System.Windows.Forms.Label
+        Me.lb_register = New System.Windows.Forms.Label
         Me.bgn = New System.Windows.Forms.Panel
-        Me.npnl1 = New zenderio.Controls.nlinedpanel
-        Me.l1 = New System.Windows.Forms.Label
-        Me.nlni2 = New zenderio.Controls.nlinedpanel
+        Me.npnl_top = New zenderio.Controls.nlinedpanel
+        Me.lb_title = New System.Windows.Forms.Label
+        Me.npnl_buttons = New zenderio.Controls.nlinedpanel
         Me.bgn.SuspendLayout()
         Me.SuspendLayout()
         '
-        'u1
+        'tb_email
         '
-        Me.u1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.u1.ForeColor = System.Drawing.SystemColors.ControlLight
-        Me.u1.Location = New System.Drawing.Point(75, 18)
-        Me.u1.MaxLength = 255
-        Me.u1.Name = "u1"
-        Me.u1.Size = New System.Drawing.Size(240, 20)
-        Me.u1.TabIndex = 5
-        Me.u1.Text = nlib.get_translation("E-mail address")
+        Me.tb_email.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.tb_email.ForeColor = System.Drawing.SystemColors.ControlLight
+        Me.tb_email.Location = New System.Drawing.Point(75, 18)
+        Me.tb_email.MaxLength = 255
+        Me.tb_email.Name = "tb_email"
+        Me.tb_email.Size = New System.Drawing.Size(240, 20)
+        Me.tb_email.TabIndex = 5
+        Me.tb_email.Text = nlib.get_translation("E-mail address")
         '
-        'u2
+        'tb_password
         '
-        Me.u2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.u2.ForeColor = System.Drawing.SystemColors.ControlLight
-        Me.u2.Location = New System.Drawing.Point(75, 49)
-        Me.u2.MaxLength = 255
-        Me.u2.Name = "u2"
-        Me.u2.PasswordChar = Global.Microsoft.VisualBasic.ChrW(8226)
-        Me.u2.Size = New System.Drawing.Size(240, 20)
-        Me.u2.TabIndex = 6
-        Me.u2.Text = nlib.get_translation("Password")
+        Me.tb_password.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.tb_password.ForeColor = System.Drawing.SystemColors.ControlLight
+        Me.tb_password.Location = New System.Drawing.Point(75, 49)
+        Me.tb_password.MaxLength = 255
+        Me.tb_password.Name = "tb_password"
+        Me.tb_password.PasswordChar = Global.Microsoft.VisualBasic.ChrW(8226)
+        Me.tb_password.Size = New System.Drawing.Size(240, 20)
+        Me.tb_password.TabIndex = 6
+        Me.tb_password.Text = nlib.get_translation("Password")
         '
-        'b1
+        'b_generate_key
         '
-        Me.b1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.b1.AutoSize = True
-        Me.b1.Location = New System.Drawing.Point(267, 93)
-        Me.b1.Name = "b1"
-        Me.b1.Size = New System.Drawing.Size(116, 23)
-        Me.b1.TabIndex = 8
-        Me.b1.Text = nlib.get_translation("Generate key")
-        Me.b1.UseVisualStyleBackColor = True
+        Me.b_generate_key.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.b_generate_key.AutoSize = True
+        Me.b_generate_key.Location = New System.Drawing.Point(267, 93)
+        Me.b_generate_key.Name = "b_generate_key"
+        Me.b_generate_key.Size = New System.Drawing.Size(116, 23)
+        Me.b_generate_key.TabIndex = 8
+        Me.b_generate_key.Text = nlib.get_translation("Generate key")
+        Me.b_generate_key.UseVisualStyleBackColor = True
         '
-        'bt2
+        'b_cancel
         '
-        Me.bt2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.bt2.AutoSize = True
-        Me.bt2.Location = New System.Drawing.Point(7, 93)
-        Me.bt2.Name = "bt2"
-        Me.bt2.Size = New System.Drawing.Size(60, 23)
-        Me.bt2.TabIndex = 9
-        Me.bt2.Text = nlib.get_translation("Cancel")
-        Me.bt2.UseVisualStyleBackColor = True
+        Me.b_cancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.b_cancel.AutoSize = True
+        Me.b_cancel.Location = New System.Drawing.Point(7, 93)
+        Me.b_cancel.Name = "b_cancel"
+        Me.b_cancel.Size = New System.Drawing.Size(60, 23)
+        Me.b_cancel.TabIndex = 9
+        Me.b_cancel.Text = nlib.get_translation("Cancel")
+        Me.b_cancel.UseVisualStyleBackColor = True
         '
-        'lb3
+        'lb_email
         '
-        Me.lb3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.lb3.AutoEllipsis = True
-        Me.lb3.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.lb3.Font = New System.Drawing.Font(nlib.usedFont, 9.0!)
-        Me.lb3.Location = New System.Drawing.Point(6, 15)
-        Me.lb3.Name = "lb3"
-        Me.lb3.Size = New System.Drawing.Size(71, 25)
-        Me.lb3.TabIndex = 11
-        Me.lb3.Text = nlib.get_translation("E-mail") & ":"
-        Me.lb3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lb_email.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.lb_email.AutoEllipsis = True
+        Me.lb_email.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.lb_email.Font = New System.Drawing.Font(nlib.usedFont, 9.0!)
+        Me.lb_email.Location = New System.Drawing.Point(6, 15)
+        Me.lb_email.Name = "lb_email"
+        Me.lb_email.Size = New System.Drawing.Size(71, 25)
+        Me.lb_email.TabIndex = 11
+        Me.lb_email.Text = nlib.get_translation("E-mail") & ":"
+        Me.lb_email.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'lb4
+        'lb_password
         '
-        Me.lb4.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.lb4.AutoEllipsis = True
-        Me.lb4.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.lb4.Font = New System.Drawing.Font(nlib.usedFont, 9.0!)
-        Me.lb4.Location = New System.Drawing.Point(6, 46)
-        Me.lb4.Name = "lb4"
-        Me.lb4.Size = New System.Drawing.Size(71, 25)
-        Me.lb4.TabIndex = 12
-        Me.lb4.Text = nlib.get_translation("Password") & ":"
-        Me.lb4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lb_password.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.lb_password.AutoEllipsis = True
+        Me.lb_password.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.lb_password.Font = New System.Drawing.Font(nlib.usedFont, 9.0!)
+        Me.lb_password.Location = New System.Drawing.Point(6, 46)
+        Me.lb_password.Name = "lb_password"
+        Me.lb_password.Size = New System.Drawing.Size(71, 25)
+        Me.lb_password.TabIndex = 12
+        Me.lb_password.Text = nlib.get_translation("Password") & ":"
+        Me.lb_password.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'lb9
+        'lb_register
         '
-        Me.lb9.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.lb9.AutoEllipsis = True
-        Me.lb9.BackColor = System.Drawing.SystemColors.Control
-        Me.lb9.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.lb9.Font = New System.Drawing.Font(nlib.usedFont, 9.0!)
-        Me.lb9.ForeColor = System.Drawing.SystemColors.MenuHighlight
-        Me.lb9.Location = New System.Drawing.Point(73, 93)
-        Me.lb9.Name = "lb9"
-        Me.lb9.Size = New System.Drawing.Size(175, 23)
-        Me.lb9.TabIndex = 15
-        Me.lb9.Text = nlib.get_translation("or register new account")
-        Me.lb9.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lb_register.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.lb_register.AutoEllipsis = True
+        Me.lb_register.BackColor = System.Drawing.SystemColors.Control
+        Me.lb_register.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.lb_register.Font = New System.Drawing.Font(nlib.usedFont, 9.0!)
+        Me.lb_register.ForeColor = System.Drawing.SystemColors.MenuHighlight
+        Me.lb_register.Location = New System.Drawing.Point(73, 93)
+        Me.lb_register.Name = "lb_register"
+        Me.lb_register.Size = New System.Drawing.Size(175, 23)
+        Me.lb_register.TabIndex = 15
+        Me.lb_register.Text = nlib.get_translation("or register new account")
+        Me.lb_register.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'bgn
         '
         Me.bgn.BackColor = System.Drawing.SystemColors.Control
-        Me.bgn.Controls.Add(Me.nlni2)
-        Me.bgn.Controls.Add(Me.u2)
-        Me.bgn.Controls.Add(Me.u1)
-        Me.bgn.Controls.Add(Me.npnl1)
-        Me.bgn.Controls.Add(Me.lb9)
-        Me.bgn.Controls.Add(Me.b1)
-        Me.bgn.Controls.Add(Me.bt2)
-        Me.bgn.Controls.Add(Me.lb4)
-        Me.bgn.Controls.Add(Me.lb3)
+        Me.bgn.Controls.Add(Me.npnl_buttons)
+        Me.bgn.Controls.Add(Me.tb_password)
+        Me.bgn.Controls.Add(Me.tb_email)
+        Me.bgn.Controls.Add(Me.npnl_top)
+        Me.bgn.Controls.Add(Me.lb_register)
+        Me.bgn.Controls.Add(Me.b_generate_key)
+        Me.bgn.Controls.Add(Me.b_cancel)
+        Me.bgn.Controls.Add(Me.lb_password)
+        Me.bgn.Controls.Add(Me.lb_email)
         Me.bgn.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.bgn.Location = New System.Drawing.Point(0, 52)
         Me.bgn.Name = "bgn"
         Me.bgn.Size = New System.Drawing.Size(391, 123)
         Me.bgn.TabIndex = 34
         '
-        'npnl1
+        'npnl_top
         '
-        Me.npnl1.color_dark = System.Drawing.SystemColors.ControlDark
-        Me.npnl1.color_light = System.Drawing.SystemColors.ControlLightLight
-        Me.npnl1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.npnl1.Location = New System.Drawing.Point(0, 0)
-        Me.npnl1.Name = "npnl1"
-        Me.npnl1.Size = New System.Drawing.Size(391, 2)
-        Me.npnl1.TabIndex = 16
+        Me.npnl_top.color_dark = System.Drawing.SystemColors.ControlDark
+        Me.npnl_top.color_light = System.Drawing.SystemColors.ControlLightLight
+        Me.npnl_top.Dock = System.Windows.Forms.DockStyle.Top
+        Me.npnl_top.Location = New System.Drawing.Point(0, 0)
+        Me.npnl_top.Name = "npnl_top"
+        Me.npnl_top.Size = New System.Drawing.Size(391, 2)
+        Me.npnl_top.TabIndex = 16
         '
-        'l1
+        'lb_title
         '
-        Me.l1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.lb_title.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.l1.AutoEllipsis = True
-        Me.l1.Font = New System.Drawing.Font(nlib.usedFont, 15.0!)
-        Me.l1.ForeColor = System.Drawing.Color.White
-        Me.l1.Location = New System.Drawing.Point(0, 13)
-        Me.l1.Name = "l1"
-        Me.l1.Size = New System.Drawing.Size(391, 36)
-        Me.l1.TabIndex = 36
-        Me.l1.Text = nlib.get_translation("Ixratec Accounts")
+        Me.lb_title.AutoEllipsis = True
+        Me.lb_title.Font = New System.Drawing.Font(nlib.usedFont, 15.0!)
+        Me.lb_title.ForeColor = System.Drawing.Color.White
+        Me.lb_title.Location = New System.Drawing.Point(0, 13)
+        Me.lb_title.Name = "lb_title"
+        Me.lb_title.Size = New System.Drawing.Size(391, 36)
+        Me.lb_title.TabIndex = 36
+        Me.lb_title.Text = nlib.get_translation("Ixratec Accounts")
         '
-        'nlni2
+        'npnl_buttons
         '
-        Me.nlni2.color_dark = System.Drawing.SystemColors.ControlDark
-        Me.nlni2.color_light = System.Drawing.SystemColors.ControlLightLight
-        Me.nlni2.Location = New System.Drawing.Point(0, 84)
-        Me.nlni2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.npnl_buttons.color_dark = System.Drawing.SystemColors.ControlDark
+        Me.npnl_buttons.color_light = System.Drawing.SystemColors.ControlLightLight
+        Me.npnl_buttons.Location = New System.Drawing.Point(0, 84)
+        Me.npnl_buttons.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
                                  Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.nlni2.Name = "nlni2"
-        Me.nlni2.Size = New System.Drawing.Size(391, 2)
-        Me.nlni2.TabIndex = 18
+        Me.npnl_buttons.Name = "npnl_buttons"
+        Me.npnl_buttons.Size = New System.Drawing.Size(391, 2)
+        Me.npnl_buttons.TabIndex = 18
         '
         'IxratecHelloLogin
         '
@@ -181,7 +181,7 @@ Partial Class IxratecHelloLogin
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Black
         Me.ClientSize = New System.Drawing.Size(391, 175)
-        Me.Controls.Add(Me.l1)
+        Me.Controls.Add(Me.lb_title)
         Me.Controls.Add(Me.bgn)
         Me.Icon = My.Resources.Resources.icon
         Me.MaximizeBox = False
@@ -195,15 +195,15 @@ Partial Class IxratecHelloLogin
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents u1 As System.Windows.Forms.TextBox
-    Friend WithEvents u2 As System.Windows.Forms.TextBox
-    Friend WithEvents b1 As System.Windows.Forms.Button
-    Friend WithEvents bt2 As System.Windows.Forms.Button
-    Friend WithEvents lb3 As System.Windows.Forms.Label
-    Friend WithEvents lb4 As System.Windows.Forms.Label
-    Friend WithEvents lb9 As System.Windows.Forms.Label
+    Friend WithEvents tb_email As System.Windows.Forms.TextBox
+    Friend WithEvents tb_password As System.Windows.Forms.TextBox
+    Friend WithEvents b_generate_key As System.Windows.Forms.Button
+    Friend WithEvents b_cancel As System.Windows.Forms.Button
+    Friend WithEvents lb_email As System.Windows.Forms.Label
+    Friend WithEvents lb_password As System.Windows.Forms.Label
+    Friend WithEvents lb_register As System.Windows.Forms.Label
     Friend WithEvents bgn As System.Windows.Forms.Panel
-    Friend WithEvents l1 As System.Windows.Forms.Label
-    Friend WithEvents npnl1 As Controls.nlinedpanel
-    Friend nlni2 As Controls.nlinedpanel
+    Friend WithEvents lb_title As System.Windows.Forms.Label
+    Friend WithEvents npnl_top As Controls.nlinedpanel
+    Friend npnl_buttons As Controls.nlinedpanel
 End Class

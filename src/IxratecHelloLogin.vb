@@ -7,9 +7,9 @@ Public Class IxratecHelloLogin
     Protected Overrides ReadOnly Property CreateParams As System.Windows.Forms.CreateParams
         Get
             On Error Resume Next
-            Dim wantTruns_cp = MyBase.CreateParams
-            wantTruns_cp.ExStyle = wantTruns_cp.ExStyle Or &H80000
-            Return wantTruns_cp
+            Dim cp = MyBase.CreateParams
+            cp.ExStyle = cp.ExStyle Or &H80000
+            Return cp
         End Get
     End Property
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
@@ -21,11 +21,11 @@ Public Class IxratecHelloLogin
         MyBase.WndProc(m)
     End Sub
 
-    Private Sub ncenter_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub IxratecHelloLogin_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         fade_in(Me.Handle, False)
     End Sub
 
-    Private Sub ncenter_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub IxratecHelloLogin_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         fade_out(Me.Handle, True)
     End Sub
 
@@ -40,8 +40,8 @@ Public Class IxratecHelloLogin
         Return lpAns
     End Function
 
-    Private Sub u1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles u1.GotFocus
-        With u1
+    Private Sub tb_email_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_email.GotFocus
+        With tb_email
             If .Text = get_translation("E-mail address") Then
                 .Text = ""
                 .ForeColor = Drawing.SystemColors.WindowText
@@ -49,8 +49,8 @@ Public Class IxratecHelloLogin
         End With
     End Sub
 
-    Private Sub u1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles u1.LostFocus
-        With u1
+    Private Sub tb_email_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_email.LostFocus
+        With tb_email
             If .Text = "" OrElse .Text = get_translation("E-mail address") Then
                 .Text = get_translation("E-mail address")
                 .ForeColor = Drawing.SystemColors.ControlLight
@@ -58,8 +58,8 @@ Public Class IxratecHelloLogin
         End With
     End Sub
 
-    Private Sub u2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles u2.GotFocus
-        With u2
+    Private Sub tb_password_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_password.GotFocus
+        With tb_password
             If .Text = get_translation("Password") Then
                 .Text = ""
                 .ForeColor = Drawing.SystemColors.WindowText
@@ -67,8 +67,8 @@ Public Class IxratecHelloLogin
         End With
     End Sub
 
-    Private Sub u2_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles u2.LostFocus
-        With u2
+    Private Sub tb_password_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_password.LostFocus
+        With tb_password
             If .Text = "" OrElse .Text = get_translation("Password") Then
                 .Text = get_translation("Password")
                 .ForeColor = Drawing.SystemColors.ControlLight
@@ -86,11 +86,11 @@ Public Class IxratecHelloLogin
         MyBase.OnFormClosing(e)
     End Sub
 
-    Private Sub lb9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lb9.Click
+    Private Sub lb_register_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lb_register.Click
         Process.Start("http://accounts.example/Auth/")
     End Sub
 
-    Private Sub bt2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt2.Click
+    Private Sub b_cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b_cancel.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
@@ -100,14 +100,14 @@ Public Class IxratecHelloLogin
         Me.MinimumSize = Me.Size
     End Sub
 
-    Private Sub b1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b1.Click
-        Dim tx2 As String = u2.Text
-        If u2.Text = get_translation("Password") Then
+    Private Sub b_generate_key_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b_generate_key.Click
+        Dim tx2 As String = tb_password.Text
+        If tb_password.Text = get_translation("Password") Then
             MsgBox(get_translation("Password format not accepted."), MsgBoxStyle.Exclamation, get_translation("Invalid password format"))
             tx2 = Nothing
             Exit Sub
         End If
-        Dim tx1 As String = u1.Text
+        Dim tx1 As String = tb_email.Text
         If tx1 = get_translation("E-mail address") OrElse tx1.IndexOf("@") < 2 Then
             MsgBox(get_translation("E-mail address format not accepted."), MsgBoxStyle.Exclamation, get_translation("Invalid e-mail format"))
             tx1 = Nothing

@@ -25,33 +25,33 @@ Partial Class ncenter
         Me.components = New System.ComponentModel.Container()
         Me.lpnl = New System.Windows.Forms.Panel()
         Me.m_right = New System.Windows.Forms.FlowLayoutPanel()
-        Me.pb1 = New zenderio.Controls.ProgressBar()
+        Me.pb_reload = New zenderio.Controls.ProgressBar()
         Me.b_more = New zenderio.Controls.actionbutton()
         Me.b_engine = New zenderio.Controls.actionbutton()
         Me.b_sync = New zenderio.Controls.actionbutton()
         Me.npnl = New zenderio.Controls.nlinedpanel()
-        Me.rb1 = New System.Windows.Forms.RadioButton()
-        Me.rb5 = New System.Windows.Forms.RadioButton()
-        Me.cb1 = New System.Windows.Forms.CheckBox()
-        Me.cb2 = New System.Windows.Forms.CheckBox()
-        Me.cb3 = New System.Windows.Forms.CheckBox()
-        Me.rb2 = New System.Windows.Forms.RadioButton()
-        Me.rb3 = New System.Windows.Forms.RadioButton()
-        Me.cb4 = New System.Windows.Forms.CheckBox()
-        Me.cb5 = New System.Windows.Forms.CheckBox()
-        Me.cb6 = New System.Windows.Forms.RadioButton()
-        Me.rb4 = New System.Windows.Forms.RadioButton()
-        Me.rb6 = New System.Windows.Forms.RadioButton()
-        Me.rb7 = New System.Windows.Forms.RadioButton()
-        Me.rb8 = New System.Windows.Forms.RadioButton()
-        Me.rb9 = New System.Windows.Forms.RadioButton()
-        Me.fp1 = New System.Windows.Forms.FlowLayoutPanel()
-        Me.fp2 = New System.Windows.Forms.FlowLayoutPanel()
-        Me.fp3 = New System.Windows.Forms.FlowLayoutPanel()
-        Me.pn1 = New System.Windows.Forms.Panel()
-        Me.lp1 = New zenderio.Controls.nlinedpanel()
-        Me.lp2 = New zenderio.Controls.nlinedpanel()
-        Me.tt1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.rb_move_and_resize_fade = New System.Windows.Forms.RadioButton()
+        Me.rb_jelly_windows = New System.Windows.Forms.RadioButton()
+        Me.cb_pixidust = New System.Windows.Forms.CheckBox()
+        Me.cb_kinesis = New System.Windows.Forms.CheckBox()
+        Me.cb_kinetic = New System.Windows.Forms.CheckBox()
+        Me.rb_fade_inactive = New System.Windows.Forms.RadioButton()
+        Me.rb_focus = New System.Windows.Forms.RadioButton()
+        Me.cb_window_shift = New System.Windows.Forms.CheckBox()
+        Me.cb_bounce = New System.Windows.Forms.CheckBox()
+        Me.rb_warp = New System.Windows.Forms.RadioButton()
+        Me.rb_visibility_fade = New System.Windows.Forms.RadioButton()
+        Me.rb_visibility_fade_aurora = New System.Windows.Forms.RadioButton()
+        Me.rb_visibility_changed_none = New System.Windows.Forms.RadioButton()
+        Me.rb_being_activated_none = New System.Windows.Forms.RadioButton()
+        Me.rb_moving_or_sizing_none = New System.Windows.Forms.RadioButton()
+        Me.fp_being_activated = New System.Windows.Forms.FlowLayoutPanel()
+        Me.fp_moving_or_sizing = New System.Windows.Forms.FlowLayoutPanel()
+        Me.fp_visibility_changed = New System.Windows.Forms.FlowLayoutPanel()
+        Me.pn_rows = New System.Windows.Forms.Panel()
+        Me.lp_below_moving_or_sizing = New zenderio.Controls.nlinedpanel()
+        Me.lp_below_being_activated = New zenderio.Controls.nlinedpanel()
+        Me.tt_buttons = New System.Windows.Forms.ToolTip(Me.components)
         Me.menu_other = New System.Windows.Forms.ContextMenu()
         Me.menustrip_other_change = New System.Windows.Forms.MenuItem()
         Me.menustrip_other_change_account = New System.Windows.Forms.MenuItem()
@@ -60,10 +60,10 @@ Partial Class ncenter
         Me.menustrip_other_development_force_emergency_mode = New System.Windows.Forms.MenuItem()
         Me.lpnl.SuspendLayout()
         Me.m_right.SuspendLayout()
-        Me.fp1.SuspendLayout()
-        Me.fp2.SuspendLayout()
-        Me.fp3.SuspendLayout()
-        Me.pn1.SuspendLayout()
+        Me.fp_being_activated.SuspendLayout()
+        Me.fp_moving_or_sizing.SuspendLayout()
+        Me.fp_visibility_changed.SuspendLayout()
+        Me.pn_rows.SuspendLayout()
         Me.SuspendLayout()
         '
         'lpnl
@@ -83,7 +83,7 @@ Partial Class ncenter
         Me.m_right.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.m_right.Controls.Add(Me.pb1)
+        Me.m_right.Controls.Add(Me.pb_reload)
         Me.m_right.Controls.Add(Me.b_more)
         Me.m_right.FlowDirection = System.Windows.Forms.FlowDirection.RightToLeft
         Me.m_right.Location = New System.Drawing.Point(542, 2)
@@ -93,13 +93,13 @@ Partial Class ncenter
         Me.m_right.Size = New System.Drawing.Size(146, 30)
         Me.m_right.TabIndex = 101
         '
-        'pb1
+        'pb_reload
         '
-        Me.pb1.Location = New System.Drawing.Point(47, 3)
-        Me.pb1.Name = "pb1"
-        Me.pb1.Size = New System.Drawing.Size(94, 23)
-        Me.pb1.TabIndex = 100
-        Me.pb1.Visible = False
+        Me.pb_reload.Location = New System.Drawing.Point(47, 3)
+        Me.pb_reload.Name = "pb_reload"
+        Me.pb_reload.Size = New System.Drawing.Size(94, 23)
+        Me.pb_reload.TabIndex = 100
+        Me.pb_reload.Visible = False
         '
         'b_more
         '
@@ -157,268 +157,268 @@ Partial Class ncenter
         Me.npnl.TabIndex = 0
         Me.npnl.TabStop = False
         '
-        'rb1
+        'rb_move_and_resize_fade
         '
-        Me.rb1.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.rb1.Image = Global.zenderio.My.Resources.Resources.effect_fade
-        Me.rb1.Location = New System.Drawing.Point(101, 3)
-        Me.rb1.Name = "rb1"
-        Me.rb1.Size = New System.Drawing.Size(92, 80)
-        Me.rb1.TabIndex = 7
-        Me.rb1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.rb1.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.rb1.UseVisualStyleBackColor = True
+        Me.rb_move_and_resize_fade.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.rb_move_and_resize_fade.Image = Global.zenderio.My.Resources.Resources.effect_fade
+        Me.rb_move_and_resize_fade.Location = New System.Drawing.Point(101, 3)
+        Me.rb_move_and_resize_fade.Name = "rb_move_and_resize_fade"
+        Me.rb_move_and_resize_fade.Size = New System.Drawing.Size(92, 80)
+        Me.rb_move_and_resize_fade.TabIndex = 7
+        Me.rb_move_and_resize_fade.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.rb_move_and_resize_fade.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.rb_move_and_resize_fade.UseVisualStyleBackColor = True
         '
-        'rb5
+        'rb_jelly_windows
         '
-        Me.rb5.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.rb5.Image = Global.zenderio.My.Resources.Resources.effect_jelly
-        Me.rb5.Location = New System.Drawing.Point(395, 3)
-        Me.rb5.Name = "rb5"
-        Me.rb5.Size = New System.Drawing.Size(92, 80)
-        Me.rb5.TabIndex = 10
-        Me.rb5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.rb5.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.rb5.UseVisualStyleBackColor = True
+        Me.rb_jelly_windows.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.rb_jelly_windows.Image = Global.zenderio.My.Resources.Resources.effect_jelly
+        Me.rb_jelly_windows.Location = New System.Drawing.Point(395, 3)
+        Me.rb_jelly_windows.Name = "rb_jelly_windows"
+        Me.rb_jelly_windows.Size = New System.Drawing.Size(92, 80)
+        Me.rb_jelly_windows.TabIndex = 10
+        Me.rb_jelly_windows.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.rb_jelly_windows.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.rb_jelly_windows.UseVisualStyleBackColor = True
         '
-        'cb1
+        'cb_pixidust
         '
-        Me.cb1.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.cb1.Image = Global.zenderio.My.Resources.Resources.effect_pixi
-        Me.cb1.Location = New System.Drawing.Point(493, 3)
-        Me.cb1.Name = "cb1"
-        Me.cb1.Size = New System.Drawing.Size(92, 80)
-        Me.cb1.TabIndex = 11
-        Me.cb1.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.cb1.UseVisualStyleBackColor = True
+        Me.cb_pixidust.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.cb_pixidust.Image = Global.zenderio.My.Resources.Resources.effect_pixi
+        Me.cb_pixidust.Location = New System.Drawing.Point(493, 3)
+        Me.cb_pixidust.Name = "cb_pixidust"
+        Me.cb_pixidust.Size = New System.Drawing.Size(92, 80)
+        Me.cb_pixidust.TabIndex = 11
+        Me.cb_pixidust.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cb_pixidust.UseVisualStyleBackColor = True
         '
-        'cb2
+        'cb_kinesis
         '
-        Me.cb2.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.cb2.Image = Global.zenderio.My.Resources.Resources.effect_kinetic
-        Me.cb2.Location = New System.Drawing.Point(297, 3)
-        Me.cb2.Name = "cb2"
-        Me.cb2.Size = New System.Drawing.Size(92, 80)
-        Me.cb2.TabIndex = 9
-        Me.cb2.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.cb2.UseVisualStyleBackColor = True
+        Me.cb_kinesis.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.cb_kinesis.Image = Global.zenderio.My.Resources.Resources.effect_kinetic
+        Me.cb_kinesis.Location = New System.Drawing.Point(297, 3)
+        Me.cb_kinesis.Name = "cb_kinesis"
+        Me.cb_kinesis.Size = New System.Drawing.Size(92, 80)
+        Me.cb_kinesis.TabIndex = 9
+        Me.cb_kinesis.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cb_kinesis.UseVisualStyleBackColor = True
         '
-        'cb3
+        'cb_kinetic
         '
-        Me.cb3.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.cb3.Image = Global.zenderio.My.Resources.Resources.effect_kinesis
-        Me.cb3.Location = New System.Drawing.Point(199, 3)
-        Me.cb3.Name = "cb3"
-        Me.cb3.Size = New System.Drawing.Size(92, 80)
-        Me.cb3.TabIndex = 8
-        Me.cb3.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.cb3.UseVisualStyleBackColor = True
+        Me.cb_kinetic.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.cb_kinetic.Image = Global.zenderio.My.Resources.Resources.effect_kinesis
+        Me.cb_kinetic.Location = New System.Drawing.Point(199, 3)
+        Me.cb_kinetic.Name = "cb_kinetic"
+        Me.cb_kinetic.Size = New System.Drawing.Size(92, 80)
+        Me.cb_kinetic.TabIndex = 8
+        Me.cb_kinetic.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cb_kinetic.UseVisualStyleBackColor = True
         '
-        'rb2
+        'rb_fade_inactive
         '
-        Me.rb2.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.rb2.Image = Global.zenderio.My.Resources.Resources.effect_fade_inactive
-        Me.rb2.Location = New System.Drawing.Point(101, 3)
-        Me.rb2.Name = "rb2"
-        Me.rb2.Size = New System.Drawing.Size(92, 80)
-        Me.rb2.TabIndex = 2
-        Me.rb2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.rb2.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.rb2.UseVisualStyleBackColor = True
+        Me.rb_fade_inactive.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.rb_fade_inactive.Image = Global.zenderio.My.Resources.Resources.effect_fade_inactive
+        Me.rb_fade_inactive.Location = New System.Drawing.Point(101, 3)
+        Me.rb_fade_inactive.Name = "rb_fade_inactive"
+        Me.rb_fade_inactive.Size = New System.Drawing.Size(92, 80)
+        Me.rb_fade_inactive.TabIndex = 2
+        Me.rb_fade_inactive.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.rb_fade_inactive.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.rb_fade_inactive.UseVisualStyleBackColor = True
         '
-        'rb3
+        'rb_focus
         '
-        Me.rb3.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.rb3.Image = Global.zenderio.My.Resources.Resources.effect_contrast_screen
-        Me.rb3.Location = New System.Drawing.Point(199, 3)
-        Me.rb3.Name = "rb3"
-        Me.rb3.Size = New System.Drawing.Size(92, 80)
-        Me.rb3.TabIndex = 3
-        Me.rb3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.rb3.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.rb3.UseVisualStyleBackColor = True
+        Me.rb_focus.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.rb_focus.Image = Global.zenderio.My.Resources.Resources.effect_contrast_screen
+        Me.rb_focus.Location = New System.Drawing.Point(199, 3)
+        Me.rb_focus.Name = "rb_focus"
+        Me.rb_focus.Size = New System.Drawing.Size(92, 80)
+        Me.rb_focus.TabIndex = 3
+        Me.rb_focus.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.rb_focus.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.rb_focus.UseVisualStyleBackColor = True
         '
-        'cb4
+        'cb_window_shift
         '
-        Me.cb4.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.cb4.Image = Global.zenderio.My.Resources.Resources.effect_shift
-        Me.cb4.Location = New System.Drawing.Point(395, 3)
-        Me.cb4.Name = "cb4"
-        Me.cb4.Size = New System.Drawing.Size(92, 80)
-        Me.cb4.TabIndex = 5
-        Me.cb4.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.cb4.UseVisualStyleBackColor = True
+        Me.cb_window_shift.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.cb_window_shift.Image = Global.zenderio.My.Resources.Resources.effect_shift
+        Me.cb_window_shift.Location = New System.Drawing.Point(395, 3)
+        Me.cb_window_shift.Name = "cb_window_shift"
+        Me.cb_window_shift.Size = New System.Drawing.Size(92, 80)
+        Me.cb_window_shift.TabIndex = 5
+        Me.cb_window_shift.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cb_window_shift.UseVisualStyleBackColor = True
         '
-        'cb5
+        'cb_bounce
         '
-        Me.cb5.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.cb5.Image = Global.zenderio.My.Resources.Resources.effect_bounce
-        Me.cb5.Location = New System.Drawing.Point(297, 3)
-        Me.cb5.Name = "cb5"
-        Me.cb5.Size = New System.Drawing.Size(92, 80)
-        Me.cb5.TabIndex = 4
-        Me.cb5.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.cb5.UseVisualStyleBackColor = True
+        Me.cb_bounce.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.cb_bounce.Image = Global.zenderio.My.Resources.Resources.effect_bounce
+        Me.cb_bounce.Location = New System.Drawing.Point(297, 3)
+        Me.cb_bounce.Name = "cb_bounce"
+        Me.cb_bounce.Size = New System.Drawing.Size(92, 80)
+        Me.cb_bounce.TabIndex = 4
+        Me.cb_bounce.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cb_bounce.UseVisualStyleBackColor = True
         '
-        'cb6
+        'rb_warp
         '
-        Me.cb6.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.cb6.Image = Global.zenderio.My.Resources.Resources.effect_warp
-        Me.cb6.Location = New System.Drawing.Point(591, 3)
-        Me.cb6.Name = "cb6"
-        Me.cb6.Size = New System.Drawing.Size(92, 80)
-        Me.cb6.TabIndex = 12
-        Me.cb6.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.cb6.UseVisualStyleBackColor = True
-        Me.cb6.Visible = False
+        Me.rb_warp.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.rb_warp.Image = Global.zenderio.My.Resources.Resources.effect_warp
+        Me.rb_warp.Location = New System.Drawing.Point(591, 3)
+        Me.rb_warp.Name = "rb_warp"
+        Me.rb_warp.Size = New System.Drawing.Size(92, 80)
+        Me.rb_warp.TabIndex = 12
+        Me.rb_warp.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.rb_warp.UseVisualStyleBackColor = True
+        Me.rb_warp.Visible = False
         '
-        'rb4
+        'rb_visibility_fade
         '
-        Me.rb4.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.rb4.Image = Global.zenderio.My.Resources.Resources.effect_creation_fade
-        Me.rb4.Location = New System.Drawing.Point(199, 3)
-        Me.rb4.Name = "rb4"
-        Me.rb4.Size = New System.Drawing.Size(92, 80)
-        Me.rb4.TabIndex = 14
-        Me.rb4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.rb4.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.rb4.UseVisualStyleBackColor = True
+        Me.rb_visibility_fade.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.rb_visibility_fade.Image = Global.zenderio.My.Resources.Resources.effect_creation_fade
+        Me.rb_visibility_fade.Location = New System.Drawing.Point(199, 3)
+        Me.rb_visibility_fade.Name = "rb_visibility_fade"
+        Me.rb_visibility_fade.Size = New System.Drawing.Size(92, 80)
+        Me.rb_visibility_fade.TabIndex = 14
+        Me.rb_visibility_fade.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.rb_visibility_fade.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.rb_visibility_fade.UseVisualStyleBackColor = True
         '
-        'rb6
+        'rb_visibility_fade_aurora
         '
-        Me.rb6.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.rb6.Image = Global.zenderio.My.Resources.Resources.effect_aurora
-        Me.rb6.Location = New System.Drawing.Point(101, 3)
-        Me.rb6.Name = "rb6"
-        Me.rb6.Size = New System.Drawing.Size(92, 80)
-        Me.rb6.TabIndex = 13
-        Me.rb6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.rb6.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.rb6.UseVisualStyleBackColor = True
+        Me.rb_visibility_fade_aurora.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.rb_visibility_fade_aurora.Image = Global.zenderio.My.Resources.Resources.effect_aurora
+        Me.rb_visibility_fade_aurora.Location = New System.Drawing.Point(101, 3)
+        Me.rb_visibility_fade_aurora.Name = "rb_visibility_fade_aurora"
+        Me.rb_visibility_fade_aurora.Size = New System.Drawing.Size(92, 80)
+        Me.rb_visibility_fade_aurora.TabIndex = 13
+        Me.rb_visibility_fade_aurora.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.rb_visibility_fade_aurora.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.rb_visibility_fade_aurora.UseVisualStyleBackColor = True
         '
-        'rb7
+        'rb_visibility_changed_none
         '
-        Me.rb7.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.rb7.Checked = True
-        Me.rb7.Image = Global.zenderio.My.Resources.Resources.effect_none
-        Me.rb7.Location = New System.Drawing.Point(3, 3)
-        Me.rb7.Name = "rb7"
-        Me.rb7.Size = New System.Drawing.Size(92, 80)
-        Me.rb7.TabIndex = 12
-        Me.rb7.TabStop = True
-        Me.rb7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.rb7.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.rb7.UseVisualStyleBackColor = True
+        Me.rb_visibility_changed_none.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.rb_visibility_changed_none.Checked = True
+        Me.rb_visibility_changed_none.Image = Global.zenderio.My.Resources.Resources.effect_none
+        Me.rb_visibility_changed_none.Location = New System.Drawing.Point(3, 3)
+        Me.rb_visibility_changed_none.Name = "rb_visibility_changed_none"
+        Me.rb_visibility_changed_none.Size = New System.Drawing.Size(92, 80)
+        Me.rb_visibility_changed_none.TabIndex = 12
+        Me.rb_visibility_changed_none.TabStop = True
+        Me.rb_visibility_changed_none.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.rb_visibility_changed_none.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.rb_visibility_changed_none.UseVisualStyleBackColor = True
         '
-        'rb8
+        'rb_being_activated_none
         '
-        Me.rb8.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.rb8.Checked = True
-        Me.rb8.Image = Global.zenderio.My.Resources.Resources.effect_none
-        Me.rb8.Location = New System.Drawing.Point(3, 3)
-        Me.rb8.Name = "rb8"
-        Me.rb8.Size = New System.Drawing.Size(92, 80)
-        Me.rb8.TabIndex = 1
-        Me.rb8.TabStop = True
-        Me.rb8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.rb8.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.rb8.UseVisualStyleBackColor = True
+        Me.rb_being_activated_none.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.rb_being_activated_none.Checked = True
+        Me.rb_being_activated_none.Image = Global.zenderio.My.Resources.Resources.effect_none
+        Me.rb_being_activated_none.Location = New System.Drawing.Point(3, 3)
+        Me.rb_being_activated_none.Name = "rb_being_activated_none"
+        Me.rb_being_activated_none.Size = New System.Drawing.Size(92, 80)
+        Me.rb_being_activated_none.TabIndex = 1
+        Me.rb_being_activated_none.TabStop = True
+        Me.rb_being_activated_none.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.rb_being_activated_none.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.rb_being_activated_none.UseVisualStyleBackColor = True
         '
-        'rb9
+        'rb_moving_or_sizing_none
         '
-        Me.rb9.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.rb9.Checked = True
-        Me.rb9.Image = Global.zenderio.My.Resources.Resources.effect_none
-        Me.rb9.Location = New System.Drawing.Point(3, 3)
-        Me.rb9.Name = "rb9"
-        Me.rb9.Size = New System.Drawing.Size(92, 80)
-        Me.rb9.TabIndex = 6
-        Me.rb9.TabStop = True
-        Me.rb9.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.rb9.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.rb9.UseVisualStyleBackColor = True
+        Me.rb_moving_or_sizing_none.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.rb_moving_or_sizing_none.Checked = True
+        Me.rb_moving_or_sizing_none.Image = Global.zenderio.My.Resources.Resources.effect_none
+        Me.rb_moving_or_sizing_none.Location = New System.Drawing.Point(3, 3)
+        Me.rb_moving_or_sizing_none.Name = "rb_moving_or_sizing_none"
+        Me.rb_moving_or_sizing_none.Size = New System.Drawing.Size(92, 80)
+        Me.rb_moving_or_sizing_none.TabIndex = 6
+        Me.rb_moving_or_sizing_none.TabStop = True
+        Me.rb_moving_or_sizing_none.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.rb_moving_or_sizing_none.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.rb_moving_or_sizing_none.UseVisualStyleBackColor = True
         '
-        'fp1
+        'fp_being_activated
         '
-        Me.fp1.AutoSize = True
-        Me.fp1.Controls.Add(Me.rb8)
-        Me.fp1.Controls.Add(Me.rb2)
-        Me.fp1.Controls.Add(Me.rb3)
-        Me.fp1.Controls.Add(Me.cb5)
-        Me.fp1.Controls.Add(Me.cb4)
-        Me.fp1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.fp1.Location = New System.Drawing.Point(0, 0)
-        Me.fp1.Margin = New System.Windows.Forms.Padding(0)
-        Me.fp1.Name = "fp1"
-        Me.fp1.Size = New System.Drawing.Size(688, 86)
-        Me.fp1.TabIndex = 20
+        Me.fp_being_activated.AutoSize = True
+        Me.fp_being_activated.Controls.Add(Me.rb_being_activated_none)
+        Me.fp_being_activated.Controls.Add(Me.rb_fade_inactive)
+        Me.fp_being_activated.Controls.Add(Me.rb_focus)
+        Me.fp_being_activated.Controls.Add(Me.cb_bounce)
+        Me.fp_being_activated.Controls.Add(Me.cb_window_shift)
+        Me.fp_being_activated.Dock = System.Windows.Forms.DockStyle.Top
+        Me.fp_being_activated.Location = New System.Drawing.Point(0, 0)
+        Me.fp_being_activated.Margin = New System.Windows.Forms.Padding(0)
+        Me.fp_being_activated.Name = "fp_being_activated"
+        Me.fp_being_activated.Size = New System.Drawing.Size(688, 86)
+        Me.fp_being_activated.TabIndex = 20
         '
-        'fp2
+        'fp_moving_or_sizing
         '
-        Me.fp2.AutoSize = True
-        Me.fp2.Controls.Add(Me.rb9)
-        Me.fp2.Controls.Add(Me.rb1)
-        Me.fp2.Controls.Add(Me.cb3)
-        Me.fp2.Controls.Add(Me.cb2)
-        Me.fp2.Controls.Add(Me.rb5)
-        Me.fp2.Controls.Add(Me.cb1)
-        Me.fp2.Controls.Add(Me.cb6)
-        Me.fp2.Dock = System.Windows.Forms.DockStyle.Top
-        Me.fp2.Location = New System.Drawing.Point(0, 88)
-        Me.fp2.Margin = New System.Windows.Forms.Padding(0)
-        Me.fp2.Name = "fp2"
-        Me.fp2.Size = New System.Drawing.Size(688, 86)
-        Me.fp2.TabIndex = 21
+        Me.fp_moving_or_sizing.AutoSize = True
+        Me.fp_moving_or_sizing.Controls.Add(Me.rb_moving_or_sizing_none)
+        Me.fp_moving_or_sizing.Controls.Add(Me.rb_move_and_resize_fade)
+        Me.fp_moving_or_sizing.Controls.Add(Me.cb_kinetic)
+        Me.fp_moving_or_sizing.Controls.Add(Me.cb_kinesis)
+        Me.fp_moving_or_sizing.Controls.Add(Me.rb_jelly_windows)
+        Me.fp_moving_or_sizing.Controls.Add(Me.cb_pixidust)
+        Me.fp_moving_or_sizing.Controls.Add(Me.rb_warp)
+        Me.fp_moving_or_sizing.Dock = System.Windows.Forms.DockStyle.Top
+        Me.fp_moving_or_sizing.Location = New System.Drawing.Point(0, 88)
+        Me.fp_moving_or_sizing.Margin = New System.Windows.Forms.Padding(0)
+        Me.fp_moving_or_sizing.Name = "fp_moving_or_sizing"
+        Me.fp_moving_or_sizing.Size = New System.Drawing.Size(688, 86)
+        Me.fp_moving_or_sizing.TabIndex = 21
         '
-        'fp3
+        'fp_visibility_changed
         '
-        Me.fp3.AutoSize = True
-        Me.fp3.Controls.Add(Me.rb7)
-        Me.fp3.Controls.Add(Me.rb6)
-        Me.fp3.Controls.Add(Me.rb4)
-        Me.fp3.Dock = System.Windows.Forms.DockStyle.Top
-        Me.fp3.Location = New System.Drawing.Point(0, 176)
-        Me.fp3.Name = "fp3"
-        Me.fp3.Size = New System.Drawing.Size(688, 86)
-        Me.fp3.TabIndex = 23
+        Me.fp_visibility_changed.AutoSize = True
+        Me.fp_visibility_changed.Controls.Add(Me.rb_visibility_changed_none)
+        Me.fp_visibility_changed.Controls.Add(Me.rb_visibility_fade_aurora)
+        Me.fp_visibility_changed.Controls.Add(Me.rb_visibility_fade)
+        Me.fp_visibility_changed.Dock = System.Windows.Forms.DockStyle.Top
+        Me.fp_visibility_changed.Location = New System.Drawing.Point(0, 176)
+        Me.fp_visibility_changed.Name = "fp_visibility_changed"
+        Me.fp_visibility_changed.Size = New System.Drawing.Size(688, 86)
+        Me.fp_visibility_changed.TabIndex = 23
         '
-        'pn1
+        'pn_rows
         '
-        Me.pn1.AutoScroll = True
-        Me.pn1.Controls.Add(Me.fp3)
-        Me.pn1.Controls.Add(Me.lp1)
-        Me.pn1.Controls.Add(Me.fp2)
-        Me.pn1.Controls.Add(Me.lp2)
-        Me.pn1.Controls.Add(Me.fp1)
-        Me.pn1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.pn1.Location = New System.Drawing.Point(0, 0)
-        Me.pn1.Name = "pn1"
-        Me.pn1.Size = New System.Drawing.Size(688, 263)
-        Me.pn1.TabIndex = 25
+        Me.pn_rows.AutoScroll = True
+        Me.pn_rows.Controls.Add(Me.fp_visibility_changed)
+        Me.pn_rows.Controls.Add(Me.lp_below_moving_or_sizing)
+        Me.pn_rows.Controls.Add(Me.fp_moving_or_sizing)
+        Me.pn_rows.Controls.Add(Me.lp_below_being_activated)
+        Me.pn_rows.Controls.Add(Me.fp_being_activated)
+        Me.pn_rows.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pn_rows.Location = New System.Drawing.Point(0, 0)
+        Me.pn_rows.Name = "pn_rows"
+        Me.pn_rows.Size = New System.Drawing.Size(688, 263)
+        Me.pn_rows.TabIndex = 25
         '
-        'lp1
+        'lp_below_moving_or_sizing
         '
-        Me.lp1.color_dark = System.Drawing.SystemColors.ControlDark
-        Me.lp1.color_light = System.Drawing.SystemColors.ControlLightLight
-        Me.lp1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.lp1.Location = New System.Drawing.Point(0, 174)
-        Me.lp1.Margin = New System.Windows.Forms.Padding(0)
-        Me.lp1.Name = "lp1"
-        Me.lp1.Size = New System.Drawing.Size(688, 2)
-        Me.lp1.TabIndex = 24
-        Me.lp1.TabStop = False
+        Me.lp_below_moving_or_sizing.color_dark = System.Drawing.SystemColors.ControlDark
+        Me.lp_below_moving_or_sizing.color_light = System.Drawing.SystemColors.ControlLightLight
+        Me.lp_below_moving_or_sizing.Dock = System.Windows.Forms.DockStyle.Top
+        Me.lp_below_moving_or_sizing.Location = New System.Drawing.Point(0, 174)
+        Me.lp_below_moving_or_sizing.Margin = New System.Windows.Forms.Padding(0)
+        Me.lp_below_moving_or_sizing.Name = "lp_below_moving_or_sizing"
+        Me.lp_below_moving_or_sizing.Size = New System.Drawing.Size(688, 2)
+        Me.lp_below_moving_or_sizing.TabIndex = 24
+        Me.lp_below_moving_or_sizing.TabStop = False
         '
-        'lp2
+        'lp_below_being_activated
         '
-        Me.lp2.color_dark = System.Drawing.SystemColors.ControlDark
-        Me.lp2.color_light = System.Drawing.SystemColors.ControlLightLight
-        Me.lp2.Dock = System.Windows.Forms.DockStyle.Top
-        Me.lp2.Location = New System.Drawing.Point(0, 86)
-        Me.lp2.Margin = New System.Windows.Forms.Padding(0)
-        Me.lp2.Name = "lp2"
-        Me.lp2.Size = New System.Drawing.Size(688, 2)
-        Me.lp2.TabIndex = 22
-        Me.lp2.TabStop = False
+        Me.lp_below_being_activated.color_dark = System.Drawing.SystemColors.ControlDark
+        Me.lp_below_being_activated.color_light = System.Drawing.SystemColors.ControlLightLight
+        Me.lp_below_being_activated.Dock = System.Windows.Forms.DockStyle.Top
+        Me.lp_below_being_activated.Location = New System.Drawing.Point(0, 86)
+        Me.lp_below_being_activated.Margin = New System.Windows.Forms.Padding(0)
+        Me.lp_below_being_activated.Name = "lp_below_being_activated"
+        Me.lp_below_being_activated.Size = New System.Drawing.Size(688, 2)
+        Me.lp_below_being_activated.TabIndex = 22
+        Me.lp_below_being_activated.TabStop = False
         '
         'menu_other
         '
@@ -451,7 +451,7 @@ Partial Class ncenter
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(688, 295)
-        Me.Controls.Add(Me.pn1)
+        Me.Controls.Add(Me.pn_rows)
         Me.Controls.Add(Me.lpnl)
         Me.Icon = Global.zenderio.My.Resources.Resources.icon
         Me.MaximizeBox = False
@@ -460,11 +460,11 @@ Partial Class ncenter
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.lpnl.ResumeLayout(False)
         Me.m_right.ResumeLayout(False)
-        Me.fp1.ResumeLayout(False)
-        Me.fp2.ResumeLayout(False)
-        Me.fp3.ResumeLayout(False)
-        Me.pn1.ResumeLayout(False)
-        Me.pn1.PerformLayout()
+        Me.fp_being_activated.ResumeLayout(False)
+        Me.fp_moving_or_sizing.ResumeLayout(False)
+        Me.fp_visibility_changed.ResumeLayout(False)
+        Me.pn_rows.ResumeLayout(False)
+        Me.pn_rows.PerformLayout()
         Me.ResumeLayout(False)
 
     End Sub
@@ -474,33 +474,33 @@ Partial Class ncenter
     Friend WithEvents lpnl As System.Windows.Forms.Panel
     Friend WithEvents npnl As zenderio.Controls.nlinedpanel
     Friend WithEvents b_sync As zenderio.Controls.actionbutton
-    Friend WithEvents rb1 As System.Windows.Forms.RadioButton
-    Friend WithEvents rb5 As System.Windows.Forms.RadioButton
-    Friend WithEvents cb1 As System.Windows.Forms.CheckBox
-    Friend WithEvents cb2 As System.Windows.Forms.CheckBox
-    Friend WithEvents cb3 As System.Windows.Forms.CheckBox
-    Friend WithEvents rb2 As System.Windows.Forms.RadioButton
-    Friend WithEvents rb3 As System.Windows.Forms.RadioButton
-    Friend WithEvents cb4 As System.Windows.Forms.CheckBox
-    Friend WithEvents cb5 As System.Windows.Forms.CheckBox
-    Friend WithEvents rb4 As System.Windows.Forms.RadioButton
-    Friend WithEvents rb6 As System.Windows.Forms.RadioButton
-    Friend WithEvents rb7 As System.Windows.Forms.RadioButton
-    Friend WithEvents rb8 As System.Windows.Forms.RadioButton
-    Friend WithEvents rb9 As System.Windows.Forms.RadioButton
-    Friend WithEvents fp1 As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents fp2 As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents lp2 As zenderio.Controls.nlinedpanel
-    Friend WithEvents fp3 As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents lp1 As zenderio.Controls.nlinedpanel
-    Friend WithEvents pb1 As zenderio.Controls.ProgressBar
-    Friend WithEvents pn1 As System.Windows.Forms.Panel
-    Friend WithEvents tt1 As System.Windows.Forms.ToolTip
+    Friend WithEvents rb_move_and_resize_fade As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_jelly_windows As System.Windows.Forms.RadioButton
+    Friend WithEvents cb_pixidust As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_kinesis As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_kinetic As System.Windows.Forms.CheckBox
+    Friend WithEvents rb_fade_inactive As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_focus As System.Windows.Forms.RadioButton
+    Friend WithEvents cb_window_shift As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_bounce As System.Windows.Forms.CheckBox
+    Friend WithEvents rb_visibility_fade As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_visibility_fade_aurora As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_visibility_changed_none As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_being_activated_none As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_moving_or_sizing_none As System.Windows.Forms.RadioButton
+    Friend WithEvents fp_being_activated As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents fp_moving_or_sizing As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents lp_below_being_activated As zenderio.Controls.nlinedpanel
+    Friend WithEvents fp_visibility_changed As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents lp_below_moving_or_sizing As zenderio.Controls.nlinedpanel
+    Friend WithEvents pb_reload As zenderio.Controls.ProgressBar
+    Friend WithEvents pn_rows As System.Windows.Forms.Panel
+    Friend WithEvents tt_buttons As System.Windows.Forms.ToolTip
     Friend WithEvents b_engine As zenderio.Controls.actionbutton
     Friend WithEvents m_right As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents b_more As zenderio.Controls.actionbutton
     Friend WithEvents menustrip_other_change As System.Windows.Forms.MenuItem
     Friend WithEvents menustrip_other_event_detection As System.Windows.Forms.MenuItem
     Friend WithEvents menustrip_other_change_color As System.Windows.Forms.MenuItem
-    Friend WithEvents cb6 As New System.Windows.Forms.RadioButton
+    Friend WithEvents rb_warp As New System.Windows.Forms.RadioButton
 End Class

@@ -33,59 +33,59 @@ Public Class ncenter
     End Property
 
     ''' <summary>
-    ''' Jelly excludes kinetic, kinesis and fade inactive. Those are cleared and disabled while rb5
+    ''' Jelly excludes kinetic, kinesis and fade inactive. Those are cleared and disabled while jelly
     ''' is checked.
     ''' </summary>
-    Private Sub rb5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb5.CheckedChanged
+    Private Sub rb_jelly_windows_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb_jelly_windows.CheckedChanged
         Try
-            Dim state As Boolean = Not rb5.Checked
-            Me.cb2.Enabled = state
-            Me.cb3.Enabled = state
+            Dim state As Boolean = Not rb_jelly_windows.Checked
+            Me.cb_kinesis.Enabled = state
+            Me.cb_kinetic.Enabled = state
             If Not state Then
-                Me.cb2.Checked = False
-                Me.cb3.Checked = False
-                ' Radio buttons are exclusive within their parent panel. Checking rb8, the none
-                ' option in fp1, clears rb2.
-                If Me.rb2.Checked Then Me.rb8.Checked = True
-                Me.rb2.Enabled = False
+                Me.cb_kinesis.Checked = False
+                Me.cb_kinetic.Checked = False
+                ' Radio buttons are exclusive within their parent panel. Checking the row's none
+                ' option clears fade inactive.
+                If Me.rb_fade_inactive.Checked Then Me.rb_being_activated_none.Checked = True
+                Me.rb_fade_inactive.Enabled = False
             Else
-                Me.rb2.Enabled = True
+                Me.rb_fade_inactive.Enabled = True
             End If
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Sub rb2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb2.CheckedChanged
+    Private Sub rb_fade_inactive_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb_fade_inactive.CheckedChanged
         Try
-            Dim state As Boolean = Not rb2.Checked
-            ' Checking rb9, the none option in fp2, clears rb5.
-            If Not state AndAlso Me.rb5.Checked Then Me.rb9.Checked = True
-            Me.rb5.Enabled = state
+            Dim state As Boolean = Not rb_fade_inactive.Checked
+            ' Checking the row's none option clears jelly.
+            If Not state AndAlso Me.rb_jelly_windows.Checked Then Me.rb_moving_or_sizing_none.Checked = True
+            Me.rb_jelly_windows.Enabled = state
         Catch ex As Exception
         End Try
     End Sub
 
     ''' <summary>
-    ''' While cb6 is checked, cb3 is disabled. cb6 is a RadioButton in fp2, so checking it also
-    ''' clears rb1, rb5 and rb9.
+    ''' While warp is checked, kinetic is disabled. Warp is a RadioButton in its row, so checking it
+    ''' also clears move and resize fade, jelly and the row's none option.
     ''' </summary>
-    Private Sub cb6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb6.CheckedChanged
+    Private Sub rb_warp_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb_warp.CheckedChanged
         Try
-            Dim is_warp As Boolean = Not cb6.Checked
-            If is_warp Then Me.cb3.Checked = False
-            Me.cb3.Enabled = is_warp
+            Dim is_warp As Boolean = Not rb_warp.Checked
+            If is_warp Then Me.cb_kinetic.Checked = False
+            Me.cb_kinetic.Enabled = is_warp
         Catch ex As Exception
         End Try
     End Sub
 
     ''' <summary>
-    ''' While cb3 is checked, cb6 is disabled.
+    ''' While kinetic is checked, warp is disabled.
     ''' </summary>
-    Private Sub cb3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb3.CheckedChanged
+    Private Sub cb_kinetic_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_kinetic.CheckedChanged
         Try
-            Dim is_kinetic As Boolean = Not cb3.Checked
-            If is_kinetic Then Me.cb6.Checked = False
-            Me.cb6.Enabled = is_kinetic
+            Dim is_kinetic As Boolean = Not cb_kinetic.Checked
+            If is_kinetic Then Me.rb_warp.Checked = False
+            Me.rb_warp.Enabled = is_kinetic
         Catch ex As Exception
         End Try
     End Sub
@@ -93,11 +93,11 @@ Public Class ncenter
     Friend Sub update_translation()
         Me.Text = nlib.get_translation("Ixratec Center")
 
-        With Me.tt1
+        With Me.tt_buttons
             .SetToolTip(Me.b_sync, nlib.get_translation("Sync content"))
             .SetToolTip(Me.b_more, nlib.get_translation("More"))
             .SetToolTip(Me.b_engine, nlib.get_translation("Emergency mode"))
-            .SetToolTip(Me.pb1, nlib.get_translation("Reload progress"))
+            .SetToolTip(Me.pb_reload, nlib.get_translation("Reload progress"))
 
             Me.menustrip_other_development_force_emergency_mode.Text = nlib.get_translation("Force emergency mode")
             Me.menustrip_other_change.Text = nlib.get_translation("Change")
@@ -119,21 +119,21 @@ Public Class ncenter
         Try
             l = nlib.database.getValueIntegerArray("ef", Nothing)
             If l IsNot Nothing Then
-                Me.rb2.Checked = l.Contains(neffects.effects_available.being_activated_fade_inactive)
-                Me.rb3.Checked = l.Contains(neffects.effects_available.being_activated_or_moved_or_sized_focus)
-                Me.cb5.Checked = l.Contains(neffects.effects_available.being_activated_bounce)
-                Me.cb4.Checked = l.Contains(neffects.effects_available.being_activated_window_shift)
-                Me.rb1.Checked = l.Contains(neffects.effects_available.move_and_resize_fade)
-                Me.cb3.Checked = l.Contains(neffects.effects_available.move_and_resize_kinetic)
-                Me.cb2.Checked = l.Contains(neffects.effects_available.move_and_resize_kinesis)
-                Me.rb5.Checked = l.Contains(neffects.effects_available.move_and_resize_jelly_windows)
-                Me.cb1.Checked = l.Contains(neffects.effects_available.move_and_resize_pixidust)
-                Me.cb6.Checked = l.Contains(neffects.effects_available.move_and_resize_warp)
+                Me.rb_fade_inactive.Checked = l.Contains(neffects.effects_available.being_activated_fade_inactive)
+                Me.rb_focus.Checked = l.Contains(neffects.effects_available.being_activated_or_moved_or_sized_focus)
+                Me.cb_bounce.Checked = l.Contains(neffects.effects_available.being_activated_bounce)
+                Me.cb_window_shift.Checked = l.Contains(neffects.effects_available.being_activated_window_shift)
+                Me.rb_move_and_resize_fade.Checked = l.Contains(neffects.effects_available.move_and_resize_fade)
+                Me.cb_kinetic.Checked = l.Contains(neffects.effects_available.move_and_resize_kinetic)
+                Me.cb_kinesis.Checked = l.Contains(neffects.effects_available.move_and_resize_kinesis)
+                Me.rb_jelly_windows.Checked = l.Contains(neffects.effects_available.move_and_resize_jelly_windows)
+                Me.cb_pixidust.Checked = l.Contains(neffects.effects_available.move_and_resize_pixidust)
+                Me.rb_warp.Checked = l.Contains(neffects.effects_available.move_and_resize_warp)
                 ' In emergency mode the visibility row is not loaded; a save keeps the stored
                 ' visibility effects.
                 If Not nlib.is_emergency_mode Then
-                    Me.rb4.Checked = l.Contains(neffects.effects_available.visibility_fade)
-                    Me.rb6.Checked = l.Contains(neffects.effects_available.visibility_fade_aurora)
+                    Me.rb_visibility_fade.Checked = l.Contains(neffects.effects_available.visibility_fade)
+                    Me.rb_visibility_fade_aurora.Checked = l.Contains(neffects.effects_available.visibility_fade_aurora)
                 End If
             End If
         Catch
@@ -148,19 +148,19 @@ Public Class ncenter
         working = True
         Dim loaded As neffects.effects_available()
         Try
-            If Me.rb2.Checked Then l.Add(neffects.effects_available.being_activated_fade_inactive)
-            If Me.rb3.Checked Then l.Add(neffects.effects_available.being_activated_or_moved_or_sized_focus)
-            If Me.cb5.Checked Then l.Add(neffects.effects_available.being_activated_bounce)
-            If Me.cb4.Checked Then l.Add(neffects.effects_available.being_activated_window_shift)
-            If Me.rb1.Checked Then l.Add(neffects.effects_available.move_and_resize_fade)
-            If Me.cb3.Checked Then l.Add(neffects.effects_available.move_and_resize_kinetic)
-            If Me.cb2.Checked Then l.Add(neffects.effects_available.move_and_resize_kinesis)
-            If Me.rb5.Checked Then l.Add(neffects.effects_available.move_and_resize_jelly_windows)
-            If Me.cb1.Checked Then l.Add(neffects.effects_available.move_and_resize_pixidust)
-            If Me.cb6.Checked Then l.Add(neffects.effects_available.move_and_resize_warp)
+            If Me.rb_fade_inactive.Checked Then l.Add(neffects.effects_available.being_activated_fade_inactive)
+            If Me.rb_focus.Checked Then l.Add(neffects.effects_available.being_activated_or_moved_or_sized_focus)
+            If Me.cb_bounce.Checked Then l.Add(neffects.effects_available.being_activated_bounce)
+            If Me.cb_window_shift.Checked Then l.Add(neffects.effects_available.being_activated_window_shift)
+            If Me.rb_move_and_resize_fade.Checked Then l.Add(neffects.effects_available.move_and_resize_fade)
+            If Me.cb_kinetic.Checked Then l.Add(neffects.effects_available.move_and_resize_kinetic)
+            If Me.cb_kinesis.Checked Then l.Add(neffects.effects_available.move_and_resize_kinesis)
+            If Me.rb_jelly_windows.Checked Then l.Add(neffects.effects_available.move_and_resize_jelly_windows)
+            If Me.cb_pixidust.Checked Then l.Add(neffects.effects_available.move_and_resize_pixidust)
+            If Me.rb_warp.Checked Then l.Add(neffects.effects_available.move_and_resize_warp)
             If Not nlib.is_emergency_mode Then
-                If Me.rb4.Checked Then l.Add(neffects.effects_available.visibility_fade)
-                If Me.rb6.Checked Then l.Add(neffects.effects_available.visibility_fade_aurora)
+                If Me.rb_visibility_fade.Checked Then l.Add(neffects.effects_available.visibility_fade)
+                If Me.rb_visibility_fade_aurora.Checked Then l.Add(neffects.effects_available.visibility_fade_aurora)
             Else
                 l.AddRange(CType(nlib.database.getValueIntegerArray("ef", {}), neffects.effects_available()).Where(Function(e) e = neffects.effects_available.visibility_fade OrElse e = neffects.effects_available.visibility_fade_aurora))
             End If
@@ -195,17 +195,17 @@ Public Class ncenter
     End Sub
 
     Private Sub update_event_handlers()
-        Me.update_event_handlers_helper(Me.fp1)
-        Me.update_event_handlers_helper(Me.fp2)
-        Me.update_event_handlers_helper(Me.fp3)
+        Me.update_event_handlers_helper(Me.fp_being_activated)
+        Me.update_event_handlers_helper(Me.fp_moving_or_sizing)
+        Me.update_event_handlers_helper(Me.fp_visibility_changed)
     End Sub
 
     Private Sub progress_change_state(ByVal state As zenderio.Controls.ProgressBar.state)
-        Me.pb1.SetProgressState(state)
+        Me.pb_reload.SetProgressState(state)
     End Sub
 
     Private Sub progress_hide()
-        With Me.pb1
+        With Me.pb_reload
             .Visible = False
         End With
         ' Cleared only here, so closing stays blocked until the bar has finished.
@@ -213,7 +213,7 @@ Public Class ncenter
     End Sub
 
     Private Sub progress_update()
-        With Me.pb1
+        With Me.pb_reload
             .Value = ticks
         End With
     End Sub
@@ -246,8 +246,8 @@ Public Class ncenter
     End Sub
 
     ''' <summary>
-    ''' Shared handler for every option in fp1, fp2 and fp3. Each change sets ticks back to 0, so
-    ''' the save only happens 50 quiet ticks after the last change. A second worker is never started
+    ''' Shared handler for every option in the three rows. Each change sets ticks back to 0, so the
+    ''' save only happens 50 quiet ticks after the last change. A second worker is never started
     ''' while is_thread is set.
     ''' </summary>
     Private Sub update_start(sender As System.Object, e As System.EventArgs)
@@ -261,7 +261,7 @@ Public Class ncenter
             ' Set before the thread starts, so a change that arrives meanwhile only resets ticks.
             is_thread = True
 
-            With Me.pb1
+            With Me.pb_reload
                 .Maximum = total_ticks
                 .SetProgressState(zenderio.Controls.ProgressBar.state.normal_green)
                 .Value = 0
@@ -286,7 +286,7 @@ Public Class ncenter
             ' The visibility row cannot be edited in emergency mode.
             If nlib.is_emergency_mode Then
                 Me.b_engine.Visible = True
-                Me.fp3.Enabled = False
+                Me.fp_visibility_changed.Enabled = False
             End If
 
             Me.menustrip_other_development_force_emergency_mode.Checked = nlib.database.getValueBoolean("fem", False)
@@ -294,7 +294,7 @@ Public Class ncenter
             If Not Me.DesignMode Then
                 ' Minimum client width is 600. Minimum client height is the bottom bar plus the
                 ' first row (32 + 86 = 118), and the frame size is added to both.
-                Me.MinimumSize = New System.Drawing.Size(600 + (Me.Width - Me.ClientSize.Width), Me.lpnl.Height + Me.fp1.Height + (Me.Height - Me.ClientSize.Height))
+                Me.MinimumSize = New System.Drawing.Size(600 + (Me.Width - Me.ClientSize.Width), Me.lpnl.Height + Me.fp_being_activated.Height + (Me.Height - Me.ClientSize.Height))
                 update_translation()
             End If
         Catch ex As Exception
@@ -325,7 +325,7 @@ Public Class ncenter
         End If
     End Sub
 
-    Private Sub nsync_Click(sender As System.Object, e As System.EventArgs) Handles b_sync.Click
+    Private Sub b_sync_Click(sender As System.Object, e As System.EventArgs) Handles b_sync.Click
         nsync.ShowDialog()
     End Sub
 

@@ -22,39 +22,39 @@ Partial Class nsync
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.p1 = New System.Windows.Forms.PictureBox
-        Me.l1 = New System.Windows.Forms.Label
-        CType(Me.p1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pic_syncing = New System.Windows.Forms.PictureBox
+        Me.lb_syncing = New System.Windows.Forms.Label
+        CType(Me.pic_syncing, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'p1
+        'pic_syncing
         '
-        Me.p1.Image = My.Resources.Resources.nsyncing
-        Me.p1.Location = New System.Drawing.Point(12, 12)
-        Me.p1.Name = "p1"
-        Me.p1.Size = New System.Drawing.Size(48, 48)
-        Me.p1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-        Me.p1.TabIndex = 0
-        Me.p1.TabStop = False
+        Me.pic_syncing.Image = My.Resources.Resources.nsyncing
+        Me.pic_syncing.Location = New System.Drawing.Point(12, 12)
+        Me.pic_syncing.Name = "pic_syncing"
+        Me.pic_syncing.Size = New System.Drawing.Size(48, 48)
+        Me.pic_syncing.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        Me.pic_syncing.TabIndex = 0
+        Me.pic_syncing.TabStop = False
         '
-        'l1
+        'lb_syncing
         '
-        Me.l1.AutoEllipsis = True
-        Me.l1.Font = New System.Drawing.Font(nlib.usedFont, 9.0!)
-        Me.l1.Location = New System.Drawing.Point(70, 12)
-        Me.l1.Name = "l1"
-        Me.l1.Size = New System.Drawing.Size(220, 48)
-        Me.l1.TabIndex = 1
-        Me.l1.Text = nlib.get_translation("Synchronizing your settings...")
-        Me.l1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lb_syncing.AutoEllipsis = True
+        Me.lb_syncing.Font = New System.Drawing.Font(nlib.usedFont, 9.0!)
+        Me.lb_syncing.Location = New System.Drawing.Point(70, 12)
+        Me.lb_syncing.Name = "lb_syncing"
+        Me.lb_syncing.Size = New System.Drawing.Size(220, 48)
+        Me.lb_syncing.TabIndex = 1
+        Me.lb_syncing.Text = nlib.get_translation("Synchronizing your settings...")
+        Me.lb_syncing.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'nsync
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(302, 72)
-        Me.Controls.Add(Me.l1)
-        Me.Controls.Add(Me.p1)
+        Me.Controls.Add(Me.lb_syncing)
+        Me.Controls.Add(Me.pic_syncing)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Icon = My.Resources.Resources.nsync
         Me.MaximizeBox = False
@@ -63,10 +63,10 @@ Partial Class nsync
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = nlib.get_translation("Sync content")
-        CType(Me.p1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pic_syncing, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents p1 As System.Windows.Forms.PictureBox
-    Friend WithEvents l1 As System.Windows.Forms.Label
+    Friend WithEvents pic_syncing As System.Windows.Forms.PictureBox
+    Friend WithEvents lb_syncing As System.Windows.Forms.Label
 End Class

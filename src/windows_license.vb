@@ -19,12 +19,12 @@ Public Class windows_license
 				MyBase.WndProc(m)
 		End Select
 	End Sub
-	Private Sub ncenter_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+	Private Sub windows_license_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 		Visible = False
 		Visible = True
 		nlib.fade_in(Me.Handle, False)
 	End Sub
-	Private Sub ncenter_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+	Private Sub windows_license_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 		nlib.fade_out(Me.Handle, True)
 		Visible = False
 	End Sub

@@ -18,7 +18,7 @@ Public Class center_tests
                    Try
                        body(core, center)
                    Finally
-                       ui.wait_for(Function() Not center.pb1.Visible, 5000)
+                       ui.wait_for(Function() Not center.pb_reload.Visible, 5000)
                        ui.stop_core(core)
                    End Try
                End Sub)
@@ -34,9 +34,9 @@ Public Class center_tests
     <Fact>
     Public Sub chosen_effects_are_saved_after_the_quiet_countdown_and_reloaded()
         with_center(Sub(core, center)
-                        center.cb2.Checked = True
+                        center.cb_kinesis.Checked = True
                         ui.pump(1000)
-                        center.cb1.Checked = True
+                        center.cb_pixidust.Checked = True
                         ' Closing while the countdown runs is refused.
                         Dim text As Func(Of String) = ui.message_box()
                         center.Close()
@@ -52,14 +52,14 @@ Public Class center_tests
                         Assert.Single(loaded(core, "effects_moving").OfType(Of neffects.effect_move_and_resize_kinesis)())
                         ' A change just after the bar hides gets one countdown of its own: saved 2 s later.
                         Dim watch As Stopwatch = Nothing
-                        AddHandler center.pb1.VisibleChanged, Sub()
+                        AddHandler center.pb_reload.VisibleChanged, Sub()
                                                                   If watch IsNot Nothing Then Exit Sub
                                                                   watch = Stopwatch.StartNew()
-                                                                  center.BeginInvoke(Sub() center.cb1.Checked = False)
+                                                                  center.BeginInvoke(Sub() center.cb_pixidust.Checked = False)
                                                               End Sub
                         Assert.True(ui.wait_for(Function() nlib.database.getValueIntegerArray("ef", Nothing).Length = 1, 5000))
                         Assert.InRange(watch.ElapsedMilliseconds, 1900, 5000)
-                        Assert.True(ui.wait_for(Function() Not center.pb1.Visible))
+                        Assert.True(ui.wait_for(Function() Not center.pb_reload.Visible))
                         center.Close()
                         Assert.True(center.IsDisposed)
                     End Sub)
@@ -69,26 +69,26 @@ Public Class center_tests
     Public Sub option_rules_jelly_locks_kinetic_kinesis_fade_inactive_and_warp_kinetic_lock_each_other()
         with_center(Sub(core, center)
                         With center
-                            .cb3.Checked = True
-                            Assert.False(.cb6.Enabled)
-                            .cb3.Checked = False
-                            Assert.True(.cb6.Enabled)
-                            .cb6.Checked = True
-                            Assert.False(.cb3.Enabled)
-                            .rb9.Checked = True
-                            Assert.True(.cb3.Enabled)
+                            .cb_kinetic.Checked = True
+                            Assert.False(.rb_warp.Enabled)
+                            .cb_kinetic.Checked = False
+                            Assert.True(.rb_warp.Enabled)
+                            .rb_warp.Checked = True
+                            Assert.False(.cb_kinetic.Enabled)
+                            .rb_moving_or_sizing_none.Checked = True
+                            Assert.True(.cb_kinetic.Enabled)
                             ' Fade inactive locks jelly.
-                            .rb2.Checked = True
-                            Assert.False(.rb5.Enabled)
-                            .cb2.Checked = True
-                            .cb3.Checked = True
+                            .rb_fade_inactive.Checked = True
+                            Assert.False(.rb_jelly_windows.Enabled)
+                            .cb_kinesis.Checked = True
+                            .cb_kinetic.Checked = True
                             ' Jelly set as a stored list loads it: it clears and locks the three.
-                            .rb5.Checked = True
-                            Assert.False(.cb2.Checked OrElse .cb3.Checked OrElse .rb2.Checked)
-                            Assert.False(.cb2.Enabled OrElse .cb3.Enabled OrElse .rb2.Enabled)
-                            Assert.True(.rb8.Checked AndAlso .rb5.Enabled)
-                            .rb1.Checked = True
-                            Assert.True(.cb2.Enabled AndAlso .cb3.Enabled AndAlso .rb2.Enabled)
+                            .rb_jelly_windows.Checked = True
+                            Assert.False(.cb_kinesis.Checked OrElse .cb_kinetic.Checked OrElse .rb_fade_inactive.Checked)
+                            Assert.False(.cb_kinesis.Enabled OrElse .cb_kinetic.Enabled OrElse .rb_fade_inactive.Enabled)
+                            Assert.True(.rb_being_activated_none.Checked AndAlso .rb_jelly_windows.Enabled)
+                            .rb_move_and_resize_fade.Checked = True
+                            Assert.True(.cb_kinesis.Enabled AndAlso .cb_kinetic.Enabled AndAlso .rb_fade_inactive.Enabled)
                         End With
                     End Sub)
     End Sub
@@ -102,11 +102,11 @@ Public Class center_tests
         ui.answer(Function(f) TypeOf f Is IxratecHelloLogin,
                   Sub(f)
                       With DirectCast(f, IxratecHelloLogin)
-                          .u1.Text = email
-                          If password IsNot Nothing Then .u2.Text = password
+                          .tb_email.Text = email
+                          If password IsNot Nothing Then .tb_password.Text = password
                           text = ui.message_box()
-                          .b1.PerformClick()
-                          If .Visible Then .bt2.PerformClick()
+                          .b_generate_key.PerformClick()
+                          If .Visible Then .b_cancel.PerformClick()
                       End With
                   End Sub)
         Return Function() text()

@@ -74,16 +74,16 @@ Public Class start_tests
                    core.open_center()
                    center = Application.OpenForms.OfType(Of ncenter)().Single()
                    Assert.True(center.b_engine.Visible)
-                   Assert.False(center.fp3.Enabled)
+                   Assert.False(center.fp_visibility_changed.Enabled)
                    Dim text As Func(Of String) = ui.message_box()
                    ui.click(center.b_engine)
                    ui.pump(100)
                    Assert.Contains("emergency mode", text())
                    ' A change saved there keeps the stored visibility effect.
-                   center.cb1.Checked = True
+                   center.cb_pixidust.Checked = True
                    Assert.True(ui.wait_for(Function() nlib.database.getValueIntegerArray("ef", Nothing).Contains(CInt(neffects.effects_available.move_and_resize_pixidust))))
                    Assert.Contains(CInt(neffects.effects_available.visibility_fade), nlib.database.getValueIntegerArray("ef", Nothing))
-                   Assert.True(ui.wait_for(Function() Not center.pb1.Visible))
+                   Assert.True(ui.wait_for(Function() Not center.pb_reload.Visible))
                    ui.stop_core(core)
                End Sub)
     End Sub
