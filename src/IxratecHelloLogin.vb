@@ -8,7 +8,7 @@ Public Class IxratecHelloLogin
         Get
             On Error Resume Next
             Dim cp = MyBase.CreateParams
-            cp.ExStyle = cp.ExStyle Or &H80000
+            cp.ExStyle = cp.ExStyle Or WS_EX_LAYERED
             Return cp
         End Get
     End Property

@@ -33,7 +33,7 @@ Partial Public Class XAML_effect_focus
         End With
         ' ORing in the current value keeps the styles WPF already set. The HWND exists only from
         ' OnSourceInitialized on.
-        nlib.SetWindowLongPtr(handle, -20, nlib.GetWindowLongPtr(handle, -20) Or &H8000000 Or &H80000 Or &H80 Or &H20)
+        nlib.SetWindowLongPtr(handle, nlib.GWL_EXSTYLE, nlib.GetWindowLongPtr(handle, nlib.GWL_EXSTYLE) Or &H8000000 Or nlib.WS_EX_LAYERED Or &H80 Or &H20)
 
         Media.RenderOptions.SetBitmapScalingMode(Me, Media.BitmapScalingMode.LowQuality)
 

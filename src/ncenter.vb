@@ -27,7 +27,7 @@ Public Class ncenter
             ' Adds one extended window style bit on top of the base styles. CreateParams is read
             ' when the handle is created, so changing this later has no effect on an existing
             ' window.
-            cp.ExStyle = cp.ExStyle Or &H80000
+            cp.ExStyle = cp.ExStyle Or nlib.WS_EX_LAYERED
             Return cp
         End Get
     End Property

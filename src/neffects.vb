@@ -144,9 +144,9 @@ Friend Module neffects
                     With disp
                         x_offset = data.position.Height
                         If data.topbottom Then
-                            .Bounds = New System.Drawing.Rectangle(data.position.Left - animation_fps, data.position.Top - field_height_half, aur_width, field_height)
+                            .Bounds = New System.Drawing.Rectangle(data.position.Left - 25, data.position.Top - field_height_half, aur_width, field_height)
                         Else
-                            .Bounds = New System.Drawing.Rectangle(data.position.Left - animation_fps, data.position.Bottom - field_height_half, aur_width, field_height)
+                            .Bounds = New System.Drawing.Rectangle(data.position.Left - 25, data.position.Bottom - field_height_half, aur_width, field_height)
                             x_offset = -x_offset
                         End If
                         x_position = .Top
@@ -520,7 +520,7 @@ Friend Module neffects
         End Sub
         Sub New()
             ' Converted to premultiplied 32 bpp, the format used for every bitmap cast here.
-            star = My.Resources.Resources.effect_pixidust.Clone(New Rectangle(0, 0, animation_fps_timed, animation_fps_timed), PixelFormat.Format32bppPArgb)
+            star = My.Resources.Resources.effect_pixidust.Clone(New Rectangle(0, 0, 40, 40), PixelFormat.Format32bppPArgb)
         End Sub
     End Class
 #End Region

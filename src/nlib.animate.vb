@@ -295,7 +295,7 @@ Partial Friend Module nlib
             Get
                 Dim cp As CreateParams = MyBase.CreateParams
                 ' WS_EX_LAYERED Or WS_EX_TRANSPARENT Or WS_EX_TOOLWINDOW Or WS_EX_NOACTIVATE
-                cp.ExStyle = cp.ExStyle Or &H80000 Or &H20 Or &H80 Or &H8000000
+                cp.ExStyle = cp.ExStyle Or WS_EX_LAYERED Or &H20 Or &H80 Or &H8000000
                 Return cp
             End Get
         End Property

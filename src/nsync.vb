@@ -16,7 +16,7 @@ Public Class nsync
         Get
             On Error Resume Next
             Dim cp As System.Windows.Forms.CreateParams = MyBase.CreateParams
-            cp.ExStyle = cp.ExStyle Or &H80000
+            cp.ExStyle = cp.ExStyle Or nlib.WS_EX_LAYERED
             Return cp
         End Get
     End Property

@@ -132,7 +132,7 @@ Public Class XAML_thumbnail
 			If s IsNot Nothing Then
 				Dim w As IntPtr = s.Handle
 				' Adds bits to the existing extended style, so the styles WPF set stay in place.
-				nlib.SetWindowLongPtr(w, -20, nlib.GetWindowLongPtr(w, -20) Or 134217728 Or 128 Or 524288 Or 32)
+				nlib.SetWindowLongPtr(w, nlib.GWL_EXSTYLE, nlib.GetWindowLongPtr(w, nlib.GWL_EXSTYLE) Or 134217728 Or 128 Or nlib.WS_EX_LAYERED Or 32)
 
 				w = Nothing
 			End If

@@ -7,7 +7,7 @@ Public Class windows_license
 			On Error Resume Next
 			Dim params As System.Windows.Forms.CreateParams = MyBase.CreateParams
 			' Adds one extended-style bit while keeping the base form's styles.
-			params.ExStyle = params.ExStyle Or 524288
+			params.ExStyle = params.ExStyle Or nlib.WS_EX_LAYERED
 			Return params
 		End Get
 	End Property
