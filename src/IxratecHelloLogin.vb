@@ -101,28 +101,23 @@ Public Class IxratecHelloLogin
     End Sub
 
     Private Sub b_generate_key_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b_generate_key.Click
-        Dim tx2 As String = tb_password.Text
+        Dim password As String = tb_password.Text
         If tb_password.Text = get_translation("Password") Then
             MsgBox(get_translation("Password format not accepted."), MsgBoxStyle.Exclamation, get_translation("Invalid password format"))
-            tx2 = Nothing
             Exit Sub
         End If
-        Dim tx1 As String = tb_email.Text
-        If tx1 = get_translation("E-mail address") OrElse tx1.IndexOf("@") < 2 Then
+        Dim email As String = tb_email.Text
+        If email = get_translation("E-mail address") OrElse email.IndexOf("@") < 2 Then
             MsgBox(get_translation("E-mail address format not accepted."), MsgBoxStyle.Exclamation, get_translation("Invalid e-mail format"))
-            tx1 = Nothing
-            tx2 = Nothing
             Exit Sub
         End If
         Try
-            database.setValue("nid", SHA1(tx1 + tx2))
+            database.setValue("nid", SHA1(email + password))
             database.save()
             Me.DialogResult = Windows.Forms.DialogResult.Yes
             Me.Close()
         Catch ex As Exception
             MsgBox(get_translation("Couldn't generate key."), MsgBoxStyle.Critical, get_translation("Key generation failed"))
         End Try
-        tx1 = Nothing
-        tx2 = Nothing
     End Sub
 End Class

@@ -29,7 +29,7 @@ Partial Public Class XAML_effect_focus
 
         'extended window style: no activation, layered, tool window, click-through
         With CType(PresentationSource.FromVisual(Me), System.Windows.Interop.HwndSource)
-            handle = CType(.Handle, IntPtr)
+            handle = .Handle
         End With
         ' ORing in the current value keeps the styles WPF already set. The HWND exists only from
         ' OnSourceInitialized on.

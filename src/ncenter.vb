@@ -139,7 +139,6 @@ Public Class ncenter
         Catch
         Finally
             working = False
-            l = Nothing
         End Try
     End Sub
 
@@ -175,8 +174,6 @@ Public Class ncenter
         Catch
         Finally
             working = False
-            l = Nothing
-            loaded = Nothing
         End Try
     End Sub
 
@@ -374,13 +371,12 @@ Public Class ncenter
         Try
             ' Toggles the stored "fem" flag, which is saved as its string form. This form does not
             ' apply the change, so a restart is required.
-            Dim tmp As Boolean = Not nlib.database.getValueBoolean("fem", False)
+            Dim forced As Boolean = Not nlib.database.getValueBoolean("fem", False)
             With nlib.database
-                .setValue("fem", CStr(tmp))
+                .setValue("fem", CStr(forced))
                 .save()
             End With
-            Me.menustrip_other_development_force_emergency_mode.Checked = tmp
-            tmp = Nothing
+            Me.menustrip_other_development_force_emergency_mode.Checked = forced
             MsgBox(nlib.get_translation("Changes will be applied after application restart."), MsgBoxStyle.Information, nlib.get_translation("Application restart required."))
         Catch ex As Exception
             MsgBox(nlib.get_translation("Error occured preventing application from changing settings."), MsgBoxStyle.Exclamation, nlib.get_translation("Settings could not be changed"))

@@ -111,7 +111,7 @@ Friend Module neffects
         Private Const field_height_half = field_height >> 1
         Private field As Bitmap
         Private Sub animate_thread(ByVal data As animation_data)
-            Dim cpx, lst As Integer
+            Dim alpha, last_alpha As Integer
             Dim aur_width As Integer = data.position.Width + 50
             Using bmp As New Bitmap(aur_width, field_height, PixelFormat.Format32bppPArgb)
                 Dim x_loop, x_offset, x_position As Integer
@@ -164,18 +164,18 @@ Friend Module neffects
                         For i As Double = 0 To 1 Step 0.0625
                             Select Case i
                                 Case Is < 0.1
-                                    cpx = CInt(255 * i / 0.1)
+                                    alpha = CInt(255 * i / 0.1)
                                 Case Is > 0.8
-                                    cpx = CInt(255 * (1 - i) / 0.2)
+                                    alpha = CInt(255 * (1 - i) / 0.2)
                                 Case Else
-                                    cpx = 255
+                                    alpha = 255
                             End Select
                             ' The band travels one window height: downward from the top edge when
                             ' showing, upward from the bottom edge when hiding.
                             .Top = x_position + CInt(x_offset * i)
-                            If cpx <> lst Then
-                                lst = cpx
-                                .cast(bmp, cpx, True)
+                            If alpha <> last_alpha Then
+                                last_alpha = alpha
+                                .cast(bmp, alpha, True)
                             End If
                             Sleep(animation_fps_timed)
                         Next
@@ -293,12 +293,6 @@ Friend Module neffects
                     val2(x) = Math.Abs(Math.Sin((a + 0.2) * smul1)) / 5
                     a += sx
                 Next
-                x = Nothing
-                smul2 = Nothing
-                smul3 = Nothing
-                smul1 = Nothing
-                v1 = Nothing
-                a = Nothing
             End Sub
             Public Sub color(ByVal color As Color)
                 cr = color.R
@@ -745,7 +739,7 @@ Friend Module neffects
         End Function
         Public Overrides Sub changing(ByRef window As window_information, ByRef previous_position As Rect, ByVal size As Boolean)
             Dim moveX, moveY As Integer
-            Dim moveHorizotnal, moveHorizontalHelper, moveVertical, moveVerticalHelper As Boolean
+            Dim moveHorizontal, moveHorizontalHelper, moveVertical, moveVerticalHelper As Boolean
             If size Then
                 ' When resizing, the moved edge decides the push. An unchanged left edge means the
                 ' right edge moved.
@@ -764,9 +758,9 @@ Friend Module neffects
                 moveY = window.position.Top - previous_position.Top
             End If
             If moveX > 0 Then
-                moveHorizotnal = True
+                moveHorizontal = True
             ElseIf moveX < 0 Then
-                moveHorizotnal = True
+                moveHorizontal = True
                 moveHorizontalHelper = True
             End If
             If moveY > 0 Then
@@ -798,7 +792,7 @@ Friend Module neffects
                                 .position.Bottom += moveY
                             End If
                         End If
-                        If moveHorizotnal Then
+                        If moveHorizontal Then
                             If moveHorizontalHelper Then
                                 If .position.Right >= window.position.Left AndAlso .position.Right <= previous_position.Left AndAlso compare_Y(pwin.position, previous_position) Then
                                     executeMove = True
@@ -868,11 +862,9 @@ Friend Module neffects
                         position.Offset(offset_x, offset_y)
                         offset_x = minX >> 2
                         offset_y = minY >> 2
-                        bounds = Nothing
                     Loop While offset_x <> Nothing OrElse offset_y <> Nothing
                     .now(handle)
                 End With
-                windowPosition_new = Nothing
             End If
         End Sub
         Public Overrides Sub changing(ByRef window As window_information, ByRef previous_position As Rect, ByVal size As Boolean)

@@ -109,7 +109,6 @@ Public Class XAML_thumbnail
 		Left = area.Left - max_transform
 		Top = area.Top
 		thumbnail.Margin = New Thickness(max_transform, 0, max_transform, 0)
-		x = 0
 
 		' Share of the width one side margin takes: 50/400 = 0.125 in the example above.
 		effect_transform.M = (max_transform / Width)
@@ -133,10 +132,7 @@ Public Class XAML_thumbnail
 				Dim w As IntPtr = s.Handle
 				' Adds bits to the existing extended style, so the styles WPF set stay in place.
 				nlib.SetWindowLongPtr(w, nlib.GWL_EXSTYLE, nlib.GetWindowLongPtr(w, nlib.GWL_EXSTYLE) Or 134217728 Or 128 Or nlib.WS_EX_LAYERED Or 32)
-
-				w = Nothing
 			End If
-			s = Nothing
 		Catch ex As Exception
 		End Try
 		RenderOptions.SetBitmapScalingMode(Me, BitmapScalingMode.NearestNeighbor)
