@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Jobs 3, 4, 5 and 6: the Center's effect choice, its option rules, the account key and the
+''' The Center's effect choice, its option rules, the account key and the
 ''' effects' colour.
 ''' </summary>
 Public Class center_tests

@@ -2,7 +2,7 @@ Imports System.Threading
 Imports effects = zenderio.neffects.effects_available
 
 ''' <summary>
-''' Job 10: each effect that runs here, driven through ncore's event handling by the desktop
+''' Each effect that runs here, driven through ncore's event handling by the desktop
 ''' stand-in's user (open windows, send events, drag with SetWindowPos) and read back from it.
 ''' </summary>
 Public Class effect_tests

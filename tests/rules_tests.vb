@@ -1,5 +1,6 @@
 ''' <summary>
-''' The rules the jobs rest on: window geometry, the animation curves and the settings file.
+''' The rules the effects and settings rest on: window geometry, the animation curves and the
+''' settings file.
 ''' </summary>
 Public Class rules_tests
     <Fact>

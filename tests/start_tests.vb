@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 1, 2, 7 and 8: the start, the tray menu and emergency mode.
+''' The start, the tray menu and emergency mode.
 ''' </summary>
 Public Class start_tests
     <Fact>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 9: Sync content exchanges "ef" and "clr" with the account's sync service.
+''' Sync content exchanges "ef" and "clr" with the account's sync service.
 ''' </summary>
 Public Class sync_tests
     ''' <summary>
