@@ -245,7 +245,7 @@ Friend Module neffects
             Public Overrides Sub main(uv As pixel)
                 ' A parabola that is zero at the top and bottom rows, shaped per column by val1.
                 a = (1 - uv.y) * uv.y * (4 * uv.y + val1(uv.rx))
-                If a > Nothing Then
+                If a > 0 Then
                     ' val2 is at most 0.2, so positive intensity is raised by up to 20 %.
                     a += a * val2(uv.rx)
                 End If
@@ -539,13 +539,13 @@ Friend Module neffects
                 End If
                 If Not quick Then
                     ' Blocks the caller in 40 ms steps until the jelly has settled back to zero.
-                    While position_current <> Nothing
+                    While position_current <> 0
                         position_calculate()
                         Sleep(animation_fps_timed)
                     End While
                 End If
-                position_to_calculate = Nothing
-                position_to = Nothing
+                position_to_calculate = 0
+                position_to = 0
                 thumbnail.Dispose()
                 thumbnail = Nothing
                 current_window = Nothing
@@ -570,12 +570,12 @@ Friend Module neffects
                 position_diff = (position_to - position_current) >> 2
                 If position_diff < 1 Then position_diff = 1
                 position_current += position_diff
-                If position_current <= position_to Then position_to = Nothing
+                If position_current <= position_to Then position_to = 0
             Else
                 position_diff = (position_current - position_to) >> 2
                 If position_diff < 1 Then position_diff = 1
                 position_current -= position_diff
-                If position_current >= position_to Then position_to = Nothing
+                If position_current >= position_to Then position_to = 0
             End If
         End Sub
         Private Sub timer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles timer.Elapsed
@@ -583,8 +583,8 @@ Friend Module neffects
                 Call position_calculate()
                 ' Once at rest the transform is reset and the timer stopped, so an idle window
                 ' costs no ticks.
-                If position_current = Nothing AndAlso position_to = Nothing Then
-                    thumbnail.transform(Nothing)
+                If position_current = 0 AndAlso position_to = 0 Then
+                    thumbnail.transform(0)
                     If is_timer Then
                         SyncLock timer
                             timer.Stop()
@@ -607,9 +607,9 @@ Friend Module neffects
                                 is_timer = False
                             End SyncLock
                         End If
-                        position_to_calculate = Nothing
-                        position_to = Nothing
-                        position_current = Nothing
+                        position_to_calculate = 0
+                        position_to = 0
+                        position_current = 0
                         SyncLock thumbnail
                             thumbnail.Dispose()
                             thumbnail = lib_thumbnail.create(current_window, True, True)
@@ -862,7 +862,7 @@ Friend Module neffects
                         position.Offset(offset_x, offset_y)
                         offset_x = minX >> 2
                         offset_y = minY >> 2
-                    Loop While offset_x <> Nothing OrElse offset_y <> Nothing
+                    Loop While offset_x <> 0 OrElse offset_y <> 0
                     .now(handle)
                 End With
             End If
@@ -922,7 +922,7 @@ Friend Module neffects
             acceleration -= 1
             ' The timer stops at zero, so the strength never goes negative while the timer is
             ' running.
-            If acceleration = Nothing Then deaccelerate.Stop()
+            If acceleration = 0 Then deaccelerate.Stop()
         End Sub
     End Class
 #End Region
@@ -1061,7 +1061,7 @@ Friend Module neffects
         AndAlso Not ncore.is_window_moving(window.handle) Then
                 With window
                     ' Bounces 25 px upward and back.
-                    muxer_position.add(.handle, .position.Left, .position.Top, Nothing, -25, bezier_curve.reverse_quartic_equivalent_bounce, bounce_value)
+                    muxer_position.add(.handle, .position.Left, .position.Top, 0, -25, bezier_curve.reverse_quartic_equivalent_bounce, bounce_value)
                 End With
             End If
         End Sub
@@ -1179,7 +1179,7 @@ Friend Module neffects
                         ' not disposed, so it can reappear without being recreated.
                         If Not is_thumbnail_hidden Then
                             is_thumbnail_hidden = True
-                            thumbnail.opacity(Nothing)
+                            thumbnail.opacity(0)
                         End If
                     End If
                 ElseIf check AndAlso Not size Then

@@ -10,7 +10,7 @@ Partial Module neffects
             limit = window.position.Width >> 1
             thumbnail = lib_thumbnail.create(window.handle, True, True)
             is_thumbnail_hidden = True
-            thumbnail.opacity(Nothing)
+            thumbnail.opacity(0)
         End Sub
     End Class
 End Module
