@@ -677,8 +677,8 @@ Friend Module neffects
             Dim moveX, moveY As Integer
             If window.state <> window_state.maximized Then
                 SyncLock ncore.window_list
-                    For Each position In ncore.window_list
-                        With position.Value
+                    For Each entry In ncore.window_list
+                        With entry.Value
                             ' Only normal, visible windows that partly overlap the activated one
                             ' are pushed. Windows fully inside it are left alone.
                             If .visible AndAlso .state = window_state.normal AndAlso Not .handle.Equals(window.handle) AndAlso Not window.position.is_inside(.position) AndAlso window.position.is_intersection(.position) Then
@@ -700,7 +700,7 @@ Friend Module neffects
                                     Else
                                         moveY = 0
                                     End If
-                                    muxer_position.add(position.Value.handle, .Left, .Top, moveX, moveY, bezier_curve.reverse_parabole, step_value)
+                                    muxer_position.add(entry.Value.handle, .Left, .Top, moveX, moveY, bezier_curve.reverse_parabole, step_value)
                                 End With
                             End If
                         End With
