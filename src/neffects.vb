@@ -6,8 +6,6 @@ Imports nlib
 Imports nlib.lib_animate
 
 Friend Module neffects
-    'does not apply to timed elements
-    Private Const animation_fps As Int32 = 25
     ''' <summary>
     ''' Used as a per-frame sleep in milliseconds: 40 ms gives 25 frames a second.
     ''' </summary>
